@@ -132,7 +132,7 @@ namespace GALDALOR.Instruments.LED {
 			// 
 			// LedProgressBar
 			// 
-			this.led1.Styles.Create("Style1", "[none]", "[none]", System.Drawing.Color.Red, System.Drawing.Color.DarkRed, GALDALOR.Instruments.Common.LEDShapeStyle.round);
+			this.led1.Styles.Create("Style1", "[none]", "[none]", System.Drawing.Color.Red, System.Drawing.Color.DarkRed, GALDALOR.Instruments.Common.LEDShapeStyle.Round);
 			this.led1.LEDs.UpdateItem(0, "Style1");
 			this.Controls.Add(this.panel1);
 			this.Name = "LedProgressBar";

@@ -139,7 +139,7 @@ Class Database
             With CarAdapter.InsertCommand
                 .Parameters.Add("@NAME", DbType.String, 0, "NAME")
                 .Parameters.Add("@PICTURE", DbType.Binary, 0, "PICTURE")
-                .Parameters.Add("@COLOUR", DbType.Int16, 0, "COLOUR")
+                .Parameters.Add("@COLOUR", DbType.Int32, 0, "COLOUR")
                 .Parameters.Add("@NOTES", DbType.String, 0, "NOTES")
                 .Parameters.Add("@FUELBURNRATE", DbType.Int16, 0, "FUELBURNRATE")
                 .Parameters.Add("@FUELTANKSIZE", DbType.Int16, 0, "FUELTANKSIZE")
@@ -164,7 +164,7 @@ Class Database
             With CarAdapter.UpdateCommand
                 .Parameters.Add("@NAME", DbType.String, 0, "NAME")
                 .Parameters.Add("@PICTURE", DbType.Binary, 0, "PICTURE")
-                .Parameters.Add("@COLOUR", DbType.Int16, 0, "COLOUR")
+                .Parameters.Add("@COLOUR", DbType.Int32, 0, "COLOUR")
                 .Parameters.Add("@NOTES", DbType.String, 0, "NOTES")
                 .Parameters.Add("@FUELBURNRATE", DbType.Int16, 0, "FUELBURNRATE")
                 .Parameters.Add("@FUELTANKSIZE", DbType.Int16, 0, "FUELTANKSIZE")
@@ -203,7 +203,7 @@ Class Database
             With DriverAdapter.InsertCommand
                 .Parameters.Add("@NAME", DbType.String, 0, "NAME")
                 .Parameters.Add("@PRONOUNCED", DbType.String, 0, "PRONOUNCED")
-                .Parameters.Add("@COLOUR", DbType.Int16, 0, "COLOUR")
+                .Parameters.Add("@COLOUR", DbType.Int32, 0, "COLOUR")
                 .Parameters.Add("@PICTURE", DbType.Binary, 0, "PICTURE")
                 .Parameters.Add("@POWER", DbType.Int16, 0, "POWER")
                 .Parameters.Add("@DYNAMICBRAKE", DbType.Boolean, 0, "DYNAMICBRAKE")
@@ -227,7 +227,7 @@ Class Database
             With DriverAdapter.UpdateCommand
                 .Parameters.Add("@NAME", DbType.String, 0, "NAME")
                 .Parameters.Add("@PRONOUNCED", DbType.String, 0, "PRONOUNCED")
-                .Parameters.Add("@COLOUR", DbType.Int16, 0, "COLOUR")
+                .Parameters.Add("@COLOUR", DbType.Int32, 0, "COLOUR")
                 .Parameters.Add("@PICTURE", DbType.Binary, 0, "PICTURE")
                 .Parameters.Add("@POWER", DbType.Int16, 0, "POWER")
                 .Parameters.Add("@DYNAMICBRAKE", DbType.Boolean, 0, "DYNAMICBRAKE")

@@ -14,7 +14,7 @@ Module EventHandlers
       myForm.BeginInvoke(New LocatorDataReceivedInvoker(AddressOf LocatorDataReceived), CarID, SensorID)
     Else
       Dim c As Car = MyCars(CarID)
-      c.Active = True
+      c.Active(True)
       Select Case MyLocators(SensorID)
         Case LocatorTypes.StartFinish
           ' Crossing start/finish always takes the car out of the pit lane, even without a pit-out
@@ -39,7 +39,7 @@ Module EventHandlers
       myForm.BeginInvoke(New PitDataReceivedInvoker(AddressOf PitDataReceived), CarID)
     Else
       Dim c As Car = MyCars(CarID)
-      c.Active = True
+      c.Active(True)
       ' With entry/exit pit types, each pit signal flips the state: the first means entering, the
       ' next means leaving. Entry-only types just set it, and start/finish clears it.
       Select Case MyPit.PitType
@@ -97,10 +97,10 @@ Module EventHandlers
       ' and out of the pit lane.
       For i As Integer = 0 To 5
         If PB.Times(i) > 0 Then 'Just need to check for at least one valid record then go for it
-          Dim c As Car = MyCars(i)
-          c.Active = True
+          Dim c As Car = MyCars(i + 1)
+          c.Active(True)
           c.Pitlane = False
-          If MyRace.Car(c) Then
+          If MyRace.IsRunning(c) Then
             If c.AddLap(PB.Times(i)) Then
               endrace = True
             End If

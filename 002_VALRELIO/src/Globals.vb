@@ -28,6 +28,7 @@ Module Globals
     Public ProgramLicensed As Boolean
     Public MySettings As RegistrySettings
     Public MyTraceFile As TraceFile
+    Public All_Off As Boolean
     Sub Main()
 
         Application.EnableVisualStyles()
@@ -101,6 +102,56 @@ Module Globals
             MySettings.Save()
             DisposeObjects()
         End If
+    End Sub
+
+    Public Sub CreateObjects()
+        MySettings = New RegistrySettings
+        MyPacers = New PaceThrottle
+        MyDB = New Database
+        MyDB.Pacers = MyPacers
+        MyPB = New Powerbase
+        MyPB.PBType = MySettings.PBType
+        MyPB.PortName = MySettings.SFPort
+        MyPit = New PitBase
+        MyPit.PitBaseType = MySettings.PitBaseType
+        MyPit.PortName = MySettings.PLPort
+        MyPit.PitType = MySettings.PLType
+        MyRace = New Race
+        MyRace.PB = MyPB
+        MyRace.Pit = MyPit
+        MyRace.Pacers = MyPacers
+        MyRace.RaceLights = frmLeaderboard.Lights
+        MyRace.RaceLights.Pit = MyPit
+        MyRace.RaceTimer = frmTimer.RaceTimer
+        MyCars = New CarCollection
+        Dim board As Object = frmLeaderboard
+        For id As Integer = 1 To 6
+            Dim c As New Car(id)
+            c.Race = MyRace
+            c.PB = MyPB
+            c.Pit = MyPit
+            c.Instruments = GetControlFromName(board, "CarInstruments" & id)
+            c.Defaults()
+            AddHandler c.Throttle.RecordThrottle, AddressOf MyPacers.PBRecordThrottle
+            MyCars.Add(c)
+        Next
+        MyRace.Cars = MyCars
+        MyPB.Cars = MyCars
+        MyThrottleProcessor = New ThrottleProcessor
+        MyScorpiusThrottleIF = New ScorpiusIF
+        MyScorpiusLocatorIF = New ScorpiusIF
+        MyLapTower = New LapTower
+        MyBluetoothDiscovery = New BluetoothDiscovery
+
+        AddHandler MyPB.PBDataReceived, AddressOf EventHandlers.PBDataReceived
+        AddHandler MyPB.ThrottleDataReceived, AddressOf MyThrottleProcessor.ThrottleDataReceived
+        AddHandler MyPB.ThrottleConnectedChanged, AddressOf MyThrottleProcessor.ThrottleConnectedChanged
+        AddHandler MyPB.RecordLap, AddressOf MyPacers.PBRecordLap
+        AddHandler MyScorpiusThrottleIF.ThrottleDataReceived, AddressOf MyThrottleProcessor.ThrottleDataReceived
+        AddHandler MyScorpiusThrottleIF.ThrottleConnectedChanged, AddressOf MyThrottleProcessor.ThrottleConnectedChanged
+        AddHandler MyScorpiusLocatorIF.LocatorDataReceived, AddressOf EventHandlers.LocatorDataReceived
+        AddHandler MyPit.DataReceived, AddressOf EventHandlers.PitDataReceived
+        AddHandler MyRace.RaceDataChanged, AddressOf frmLeaderboard.UpdateDisplay
     End Sub
 
     Public Sub DisposeObjects()

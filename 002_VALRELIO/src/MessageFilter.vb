@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 
 ''' <summary>
 ''' Application-wide filter for race hotkeys. Returning True swallows the key so the focused control
-''' never sees it; keys act only on key down while MyRace() is true.
+''' never sees it; keys act only on key down while MyRace.IsRunning is true.
 ''' </summary>
 Public Class MessageFilter
     Implements IMessageFilter
@@ -25,8 +25,8 @@ Public Class MessageFilter
         Dim result As Boolean
         ' Either Shift key counts, despite the name.
         Dim LeftShiftPressed As Boolean = ((VALRELIO.MessageFilter.GetKeyState(CInt(Keys.LShiftKey)) < 0) Or (VALRELIO.MessageFilter.GetKeyState(CInt(Keys.RShiftKey)) < 0))
-        ' And evaluates both sides, so MyRace() is called for every message, not just key downs.
-        If m.Msg = WM_KEYDOWN And MyRace() Then    'is a key down and racing
+        ' And evaluates both sides, so MyRace.IsRunning is read for every message, not just key downs.
+        If m.Msg = WM_KEYDOWN And MyRace.IsRunning Then    'is a key down and racing
             Select Case key
                 ' F1 to F6 map to Cars(1) to Cars(6). The key is swallowed even when
                 ' PenaltyMarshall is off and nothing changes.

@@ -47,6 +47,7 @@ Public Class Race
     Private pLightTimerCount As Integer
     Private pTrackCallTimer As Windows.Forms.Timer
     Private pStartTime As DateTime
+    Private pTrackCallStart As Decimal
     Private pPBStartTime As Decimal
     Private pRaceLights As Lights
     Private pRaceTimer As GALDALOR.Instruments.NumericLed.LEDCountdownClock
@@ -201,6 +202,8 @@ Public Class Race
                         Case TypeValues.GrandPrix, TypeValues.Endurance, TypeValues.Pursuit
                             CalculateFinalResult()
                     End Select
+                Case StatusValues.Saving
+                    MyDB.SaveRace(Me)
                 Case StatusValues.Ended
                     If MyLapTower.IsOpen Then MyLapTower.EndRace()
             End Select
@@ -267,7 +270,7 @@ Public Class Race
         If frm.InvokeRequired Then
             frm.BeginInvoke(New MethodInvoker(AddressOf CheckForEnd))
         Else
-            If Type = TypeValues.GrandPrix AndAlso (Status = StatusValues.Running OrElse Status = StatusValues.LeaderFinished) AndAlso Not Me.IsRunning Then
+            If (Status = StatusValues.Running OrElse Status = StatusValues.LeaderFinished) AndAlso Not Me.IsRunning Then
                 ' C7042 ends the race here; PBPro is told to stop and is resumed first if paused
                 ' by a track call.
                 Select Case PB.PBType
@@ -328,11 +331,40 @@ Public Class Race
             TrackCall() = True
         End If
     End Sub
+    ''' <summary>
+    ''' A throttle's track-call button: while the race runs it resumes a call that is on, otherwise
+    ''' it calls one for c.
+    ''' </summary>
+    Public Sub ToggleTrackCall(ByVal c As Car)
+        If Not (Status = StatusValues.Running Or Status = StatusValues.LeaderFinished) Then Exit Sub
+        Select Case PB.PBType
+            Case Powerbase.PowerbaseType.C7042
+                If TrackCall Then ResumeRace() Else PauseRace(c)
+            Case Powerbase.PowerbaseType.PBPro
+                If TrackCall Then PbPro.ResumeRace(PB) Else PbPro.PauseRace(PB)
+        End Select
+    End Sub
     Public Property TrackCall(Optional ByVal originator As Car = Nothing) As Boolean
         Get
             Return pTrackCall
         End Get
         Set(ByVal value As Boolean)
+            ' The ambers flash while a call is on; its length is added to each car's lap in
+            ' progress, and the greens show for 3 s when it ends.
+            If value And Not pTrackCall Then
+                pTrackCallStart = PB.ClockTime
+                RaceLights.TrackCallStart()
+                RaceLights.Visible = True
+            ElseIf pTrackCall And Not value Then
+                For Each c In Cars
+                    c.TrackCallTime(c.LapCount + 1) += PB.ClockTime - pTrackCallStart
+                Next
+                If Status <> StatusValues.Ending Then
+                    RaceLights.GreenOn()
+                    pLightTimer.Interval = 3000
+                    pLightTimer.Start()
+                End If
+            End If
             ' Event is raised even if the value is unchanged.
             pTrackCall = value
             If Not pTrackCall Then
@@ -449,7 +481,7 @@ Public Class Race
                                 Status = StatusValues.Running
                         End Select
                 End Select
-            Case StatusValues.Running
+            Case StatusValues.FreePractice, StatusValues.Running, StatusValues.LeaderFinished
                 pLightTimer.Stop()
                 RaceLights.Visible = False
                 Pit.PLProNumber(-1)
@@ -465,6 +497,7 @@ Public Class Race
                     c.Instruments.Visible = c.Visible
                 Next
                 Status = StatusValues.Saving
+                Status = StatusValues.Ended
         End Select
     End Sub
     ''' <summary>

@@ -161,8 +161,115 @@ Public Class RegistrySettings
     Public CarPerformance As Boolean
 
     Sub New()
-
+        Load()
     End Sub
+
+    ''' <summary>
+    ''' Reads back what Save writes. A value that is missing, as on a first run, takes its default.
+    ''' </summary>
+    Sub Load()
+        Dim key As RegistryKey
+        key = My.Computer.Registry.CurrentUser.CreateSubKey("Software\VALRELIO")
+
+        With key
+            Me.SFPort = .GetValue("SFPort", "NONE")
+            Me.PBType = CInt(.GetValue("PBType", CInt(Powerbase.PowerbaseType.C7042)))
+            Me.PLPort = .GetValue("PLPort", "NONE")
+            Me.PitBaseType = CInt(.GetValue("PitBaseType", CInt(PitBase.PitBaseTypeValues.PitPro)))
+            Me.PLType = CInt(.GetValue("PLType", CInt(PitBase.PitTypeValues.PitEntryExitBeforeSF)))
+            Me.DBFile = .GetValue("DBFile", "")
+            Me.WirelessTimeout = CInt(.GetValue("WirelessTimeout", 10))
+            Me.WirelessReconnect = CBool(.GetValue("WirelessReconnect", True))
+            Me.ScorpiusPort = .GetValue("ScorpiusPort", "NONE")
+            Me.ScorpiusChannel = CInt(.GetValue("ScorpiusChannel", 1))
+            Me.ScorpiusLocatorPort = .GetValue("ScorpiusLocatorPort", "NONE")
+            Me.LapTowerPort = .GetValue("LapTowerPort", "NONE")
+            Me.AuxTransmit = CBool(.GetValue("AuxTransmit", False))
+            Me.DisplayLabel = CInt(.GetValue("DisplayLabel", CInt(DisplayLabelType.DriverName)))
+            Me.DisplayColour = CInt(.GetValue("DisplayColour", CInt(DisplayColourTypes.System)))
+            Me.SystemColour1 = LoadColour(key, "SystemColour1", Color.Red)
+            Me.SystemColour2 = LoadColour(key, "SystemColour2", Color.LawnGreen)
+            Me.SystemColour3 = LoadColour(key, "SystemColour3", Color.DeepSkyBlue)
+            Me.SystemColour4 = LoadColour(key, "SystemColour4", Color.Orange)
+            Me.SystemColour5 = LoadColour(key, "SystemColour5", Color.White)
+            Me.SystemColour6 = LoadColour(key, "SystemColour6", Color.Yellow)
+            Me.ShowStatusBar = CBool(.GetValue("ShowStatusBar", True))
+            Me.WindowSize = New Size(CInt(.GetValue("WindowWidth", 1024)), CInt(.GetValue("WindowHeight", 768)))
+            Me.WindowState = CInt(.GetValue("WindowState", 0))
+            Me.WindowLocation = New Point(CInt(.GetValue("WindowLeft", 0)), CInt(.GetValue("WindowTop", 0)))
+            Me.DisplayTickerTape = CBool(.GetValue("DisplayTickerTape", True))
+            Me.WindowSplitRaceMgrV = CInt(.GetValue("WindowSplitRaceMgrV", 300))
+            Me.WindowSplitRaceMgrH = CInt(.GetValue("WindowSplitRaceMgrH", 250))
+            Me.WindowSplitCarV = CInt(.GetValue("WindowSplitCarV", 150))
+            Me.WindowSplitDriverV = CInt(.GetValue("WindowSplitDriverV", 150))
+            Me.WindowSplitTrackV = CInt(.GetValue("WindowSplitTrackV", 150))
+            Me.WindowSplitLocatorV = CInt(.GetValue("WindowSplitLocatorV", 150))
+            Me.SoundGo = .GetValue("SoundGo", "Default")
+            Me.SoundWinner = .GetValue("SoundWinner", "Default")
+            Me.SoundLeading = .GetValue("SoundLeading", "Default")
+            Me.SoundLap = .GetValue("SoundLap", "Default")
+            Me.SoundFantastic = .GetValue("SoundFantastic", "Default")
+            Me.SoundPitlane = .GetValue("SoundPitlane", "Default")
+            Me.SoundPitGo = .GetValue("SoundPitGo", "Default")
+            Me.SoundPitStop = .GetValue("SoundPitStop", "Default")
+            Me.SoundRaceExit = .GetValue("SoundRaceExit", "Default")
+            Me.SoundQlyFinish = .GetValue("SoundQlyFinish", "Default")
+            Me.SoundAlarm = .GetValue("SoundAlarm", "Default")
+            Me.LightIF = .GetValue("LightIF", "None")
+            Me.LightPort = .GetValue("LightPort", "NONE")
+            Me.Red1 = CInt(.GetValue("Red1", 1))
+            Me.Red2 = CInt(.GetValue("Red2", 2))
+            Me.Red3 = CInt(.GetValue("Red3", 3))
+            Me.Red4 = CInt(.GetValue("Red4", 4))
+            Me.Red5 = CInt(.GetValue("Red5", 5))
+            Me.Green = CInt(.GetValue("Green", 6))
+            Me.Amber = CInt(.GetValue("Amber", 7))
+            Me.TrackCallDelay = CDec(.GetValue("TrackCallDelay", 1D))
+            Me.AutoTrackCallEnabled = CBool(.GetValue("AutoTrackCallEnabled", False))
+            Me.AutoTrackCallTime = CDec(.GetValue("AutoTrackCallTime", 1D))
+            Me.RefuelTime = CDec(.GetValue("RefuelTime", 1D))
+            Me.DisableOnEmpty = CInt(.GetValue("DisableOnEmpty", CInt(EmptyBehaviourTypes.Normal)))
+            Me.RefuelRate = CDec(.GetValue("RefuelRate", 1D))
+            Me.PowerStart = CBool(.GetValue("PowerStart", True))
+            Me.PowerEnd = CInt(.GetValue("PowerEnd", CInt(PowerEndTypes.Normal)))
+            Me.LastLap = CBool(.GetValue("LastLap", False))
+            Me.TrackCallStop = CBool(.GetValue("TrackCallStop", True))
+            Me.TrackCallRefuel = CBool(.GetValue("TrackCallRefuel", False))
+            Me.PenaltyFalseStart = CBool(.GetValue("PenaltyFalseStart", False))
+            Me.PenaltyTrackCall = CBool(.GetValue("PenaltyTrackCall", False))
+            Me.PenaltyPitSpeeding = CBool(.GetValue("PenaltyPitSpeeding", False))
+            Me.PenaltyTrackCallOvertaking = CBool(.GetValue("PenaltyTrackCallOvertaking", False))
+            Me.PenaltyMarshall = CBool(.GetValue("PenaltyMarshall", False))
+            Me.Penalty1Action = CInt(.GetValue("Penalty1Action", CInt(PenaltyActionTypes.DriveThrough)))
+            Me.Penalty1Time = CDec(.GetValue("Penalty1Time", 0D))
+            Me.Penalty2Action = CInt(.GetValue("Penalty2Action", CInt(PenaltyActionTypes.DriveThrough)))
+            Me.Penalty2Time = CDec(.GetValue("Penalty2Time", 0D))
+            Me.Penalty3Action = CInt(.GetValue("Penalty3Action", CInt(PenaltyActionTypes.DriveThrough)))
+            Me.Penalty3Time = CDec(.GetValue("Penalty3Time", 0D))
+            Me.Penalty3Effect = CInt(.GetValue("Penalty3Effect", CInt(Penalty3EffectTypes.None)))
+            Me.Penalty3Slow = CBool(.GetValue("Penalty3Slow", False))
+            Me.Penalty1EndAmt = CDec(.GetValue("Penalty1EndAmt", 0D))
+            Me.Penalty2EndAmt = CDec(.GetValue("Penalty2EndAmt", 0D))
+            Me.Penalty3EndAmt = CDec(.GetValue("Penalty3EndAmt", 0D))
+            Me.PenaltyAllowRefuel = CBool(.GetValue("PenaltyAllowRefuel", False))
+            Me.TestPaceCars = CBool(.GetValue("TestPaceCars", False))
+            Me.BurnFuel = CBool(.GetValue("BurnFuel", False))
+            Me.CarPerformance = CBool(.GetValue("CarPerformance", False))
+            .Close()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Save writes Color.Name: a known colour's name, or hex ARGB for any other colour.
+    ''' </summary>
+    Private Function LoadColour(ByVal key As RegistryKey, ByVal name As String, ByVal fallback As Color) As Color
+        Dim s As String = key.GetValue(name, fallback.Name)
+        Dim c As Color = Color.FromName(s)
+        If c.IsKnownColor Then Return c
+        Dim argb As Integer
+        If Integer.TryParse(s, Globalization.NumberStyles.HexNumber, Nothing, argb) Then Return Color.FromArgb(argb)
+        Return fallback
+    End Function
 
     Sub Save()
         Dim key As RegistryKey

@@ -13,6 +13,18 @@ Module Sounds
     Public Const SoundWinner = 9
     Public Const SoundQlyFinish = 10
     Public Const SoundAlarm = 11
+    Public Const RaceLightsOut = SoundGo
+    Public Const RaceTrackCall = SoundAlarm
+    Public Enum SoundFiles
+        FastestLap = SoundFantastic
+        Lap = SoundLap
+        YouAreLeading_GP = SoundLeading
+        Full = SoundPitGo
+        PitEntry_Car = SoundPitlane
+        NearlyOutOfFuel = SoundPitStop
+        Disqualified = SoundRaceExit
+        Winner_GP = SoundWinner
+    End Enum
     Public MusicLibrary As csMusicLibrary
     Private LastSoundTime As Date
     Private LastSound As Integer

@@ -198,7 +198,7 @@ Public Class Throttle
                 ' A TrackCall brake button counts only while the car is below pMin on a C7042.
                 If pBrakeIn And BrakeButton = BrakeButtonType.TrackCall And pCar.PB.PBType = Powerbase.PowerbaseType.C7042 Then
                     'We have a brake button set to trackcall
-                    If pCar.Race(pCar) And pCar.LapCount >= 0 Then
+                    If pCar.Race.IsRunning(pCar) And pCar.LapCount >= 0 Then
                         RaiseEvent TrackCall(pCar)
                     End If
                     RaiseEvent NoFuel()
@@ -342,7 +342,7 @@ Public Class Throttle
         End Select
 
         'Trackcall check
-        If pCar.Race(Nothing) And pCar.Race.TrackCall(Nothing) Then
+        If pCar.Race.IsRunning(Nothing) And pCar.Race.TrackCall(Nothing) Then
             If MySettings.TrackCallStop Then
                 s = 0
             Else
@@ -625,6 +625,18 @@ Public Class Throttle
     Public Sub UpdateTimeout()
         If Not pWThrottle Is Nothing Then pWThrottle.SetTimeout(MySettings.WirelessTimeout)
     End Sub
+    Public Sub EnableBluetooth(ByVal radio As InTheHand.Net.Bluetooth.BluetoothRadio, ByVal address As InTheHand.Net.BluetoothAddress)
+        DisableBluetooth()
+        pWThrottle = New BluetoothThrottle(radio, address, pCar.ID)
+        AddHandler pWThrottle.ThrottleDataReceived, AddressOf MyThrottleProcessor.ThrottleDataReceived
+        AddHandler pWThrottle.ThrottleConnectedChanged, AddressOf MyThrottleProcessor.ThrottleConnectedChanged
+        AddHandler pWThrottle.ThrottleConnectionEnded, AddressOf MyThrottleProcessor.ThrottleConnectionEnded
+    End Sub
+    Public Sub DisableBluetooth()
+        If pWThrottle Is Nothing Then Exit Sub
+        pWThrottle.Dispose()
+        pWThrottle = Nothing
+    End Sub
     Public Property SwitchButton() As SwitchButtonType
         Get
             Return pSwitchButton
@@ -721,7 +733,7 @@ Public Class Throttle
                     'This only applies to C7042s
                     If pSwitchValue Then
                         If pCar.PB.PBType = Powerbase.PowerbaseType.C7042 Then
-                            If pCar.Race(pCar) And pCar.LapCount >= 0 Then
+                            If pCar.Race.IsRunning(pCar) And pCar.LapCount >= 0 Then
                                 RaiseEvent TrackCall(pCar)
                             End If
                         End If

@@ -22,7 +22,7 @@ Public Class frmAnalytics
         MyBase.Hide()
     End Sub
 
-    Public Shadows Sub Show()
+    Public Overloads Sub Show()
         ' Unknown means Hide has not run yet, so the first Show docks the window on the right.
         If pLastDockState = WeifenLuo.WinFormsUI.Docking.DockState.Unknown Then pLastDockState = WeifenLuo.WinFormsUI.Docking.DockState.DockRight
         frmMain.AnalyticsToolStripMenuItem.Checked = True

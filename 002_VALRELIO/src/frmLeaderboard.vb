@@ -203,7 +203,7 @@ Public Class frmLeaderboard
     ''' The stored state is Unknown until the first Hide, so the first Show opens the form as a
     ''' document.
     ''' </summary>
-    Public Shadows Sub Show()
+    Public Overloads Sub Show()
         ' Try to restore the last dock state
         If pLastDockState = DockState.Unknown Then pLastDockState = DockState.Document
         ' Check the Leaderboard Menu

@@ -692,6 +692,11 @@ Public Class frmMain
 
         UpdateApplication()
     End Sub
+    Private Sub UpdateApplication()
+        ' Only a copy installed from an update location can update itself, and frmUpdateStatus
+        ' would then show the download. This copy was installed from its build folder.
+        MsgBox("This copy of VALRELIO was not installed from an update location, so it cannot update itself.", MsgBoxStyle.Information, "Check for updates")
+    End Sub
 #End Region
 
 #Region "Form Control"

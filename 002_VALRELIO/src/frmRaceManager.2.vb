@@ -563,4 +563,105 @@ Partial Public Class frmRaceManager
         End With
     End Sub
 
+    ''' <summary>
+    ''' One bar per ticked entry with the penalties of all its laps, named like the other graphs.
+    ''' </summary>
+    Private Sub DrawPenaltiesGraph()
+        Dim Bar As BarItem
+        Dim PointList As New PointPairList
+        Dim PenaltyCmd As SQLite.SQLiteCommand
+        Dim n As Integer = 0
+
+        With Graph6
+            .GraphPane.CurveList.Clear()
+            .GraphPane.GraphObjList.Clear()
+
+            PenaltyCmd = MyDB.Connection.CreateCommand
+            PenaltyCmd.CommandText = "SELECT TOTAL(Penalties) FROM Lap WHERE EntryID=@EntryID"
+            For Person As Integer = 0 To ResultGrid.Rows.Count - 1
+                If ResultGrid.Rows(Person).Cells(0).Value Then
+                    n += 1
+                    PenaltyCmd.Parameters.Clear()
+                    PenaltyCmd.Parameters.AddWithValue("@EntryID", ResultGrid.Rows(Person).Tag)
+                    PointList.Add(n, PenaltyCmd.ExecuteScalar)
+                End If
+            Next Person
+            PenaltyCmd.Dispose()
+
+            Bar = .GraphPane.AddBar("Penalties", PointList, Color.Orange)
+            Bar.Bar.Fill = New Fill(Color.Orange, Color.White, Color.Orange, 90.0F)
+            If PointLabels.Checked Then
+                AddBarLabels(.GraphPane, Bar)
+            End If
+
+            .GraphPane.Title.Text = "Penalties"
+            .GraphPane.XAxis.Title.Text = "Result"
+            .GraphPane.XAxis.Type = AxisType.Text
+            ' Entry names as built by DrawMaxMinGraph, which walks the same ticked rows.
+            .GraphPane.XAxis.Scale.TextLabels = Graph2.GraphPane.XAxis.Scale.TextLabels
+            .GraphPane.XAxis.MajorTic.IsBetweenLabels = True
+            .GraphPane.YAxis.Title.Text = "Penalties"
+            .GraphPane.YAxis.MajorGrid.IsVisible = True
+            .GraphPane.IsFontsScaled = False
+            .AxisChange()
+            .Refresh()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Writes each point's value above it. Every graph here has a text axis, where point i sits
+    ''' at i + 1.
+    ''' </summary>
+    Private Sub AddCurveLabels(ByVal pane As GraphPane, ByVal curve As LineItem)
+        For i As Integer = 0 To curve.Points.Count - 1
+            AddPointLabel(pane, i + 1, curve.Points(i).Y, curve.Points(i).Y, False)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Writes each non-zero bar's value at its end: the top of its stack, or its right end when
+    ''' the bars lie along the Y axis.
+    ''' </summary>
+    Private Sub AddBarLabels(ByVal pane As GraphPane, ByVal bar As BarItem)
+        Dim Handler As New ValueHandler(pane, False)
+        Dim BaseValue, LowValue, HighValue As Double
+        Dim Horizontal As Boolean = pane.BarSettings.Base = BarBase.Y
+        Dim Shown As Double
+        For i As Integer = 0 To bar.Points.Count - 1
+            Shown = If(Horizontal, bar.Points(i).X, bar.Points(i).Y)
+            If Shown <> 0 Then
+                Handler.GetValues(bar, i, BaseValue, LowValue, HighValue)
+                AddPointLabel(pane, i + 1, HighValue, Shown, Horizontal)
+            End If
+        Next
+    End Sub
+
+    Private Sub AddPointLabel(ByVal pane As GraphPane, ByVal position As Double, ByVal value As Double, ByVal shown As Double, ByVal horizontal As Boolean)
+        Dim Text As TextObj
+        If horizontal Then
+            Text = New TextObj(shown.ToString("0.###"), value, position, CoordType.AxisXYScale, AlignH.Left, AlignV.Center)
+        Else
+            Text = New TextObj(shown.ToString("0.###"), position, value, CoordType.AxisXYScale, AlignH.Center, AlignV.Bottom)
+        End If
+        Text.FontSpec.Size = 8
+        Text.FontSpec.Border.IsVisible = False
+        Text.FontSpec.Fill.IsVisible = False
+        Text.ZOrder = ZOrder.A_InFront
+        pane.GraphObjList.Add(Text)
+    End Sub
+
+    Private Sub ResultGrid_CurrentCellDirtyStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResultGrid.CurrentCellDirtyStateChanged
+        ' A Show tick is committed at once, so the graphs follow it.
+        If ResultGrid.IsCurrentCellDirty Then ResultGrid.CommitEdit(DataGridViewDataErrorContexts.Commit)
+    End Sub
+
+    Private Sub ResultGrid_CellValueChanged(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles ResultGrid.CellValueChanged
+        If Not pRefreshing AndAlso e.ColumnIndex = 0 AndAlso e.RowIndex >= 0 Then RefreshGraphs()
+    End Sub
+
+    Private Sub ResultGrid_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ResultGrid.SelectionChanged, PointLabels.CheckedChanged
+        ' The selected entry is drawn thicker, and PointLabels adds or removes the value labels.
+        If Not pRefreshing Then RefreshGraphs()
+    End Sub
+
 End Class

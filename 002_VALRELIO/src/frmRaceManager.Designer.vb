@@ -1,6 +1,21 @@
 Partial Class frmRaceManager
     Inherits WeifenLuo.WinFormsUI.Docking.DockContent
 
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
 #Region "Windows Form Designer generated code"
 
     <System.Diagnostics.DebuggerStepThrough()> _
@@ -1420,5 +1435,108 @@ Partial Class frmRaceManager
     End Sub
 
 #End Region
+
+    Friend WithEvents SplitContainerV As System.Windows.Forms.SplitContainer
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents NodeImage As ARMSoft.FlexibleTreeView.NodeImage
+    Friend WithEvents NodeNameTextBox As ARMSoft.FlexibleTreeView.NodeTextBox
+    Friend WithEvents NodeModeComboBox As ARMSoft.FlexibleTreeView.NodeComboBox
+    Friend WithEvents NodeDurationNumeric As ARMSoft.FlexibleTreeView.NodeNumeric
+    Friend WithEvents NodeTrackComboBox As ARMSoft.FlexibleTreeView.NodeComboBox
+    Friend WithEvents NodeDateTextBox As ARMSoft.FlexibleTreeView.NodeTextBox
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents RaceAddButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents RaceDuplicateButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents RaceDeleteButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RaceWizardButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents RaceReRunButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents RacePointsButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RacePracticeButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RaceStartButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents RacePauseButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents RaceStopButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripContainer2 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents SplitContainerH As System.Windows.Forms.SplitContainer
+    Friend WithEvents TabControl As System.Windows.Forms.TabControl
+    Friend WithEvents PointsPage As System.Windows.Forms.TabPage
+    Friend WithEvents PointsGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents DriverName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Points1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Points2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Points3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Points4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Points5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Points6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents PointsLaps As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents PointsTotal As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SummaryPage As System.Windows.Forms.TabPage
+    Friend WithEvents Driver3 As System.Windows.Forms.Label
+    Friend WithEvents Driver2 As System.Windows.Forms.Label
+    Friend WithEvents Title1 As System.Windows.Forms.Label
+    Friend WithEvents Title2 As System.Windows.Forms.Label
+    Friend WithEvents Title3 As System.Windows.Forms.Label
+    Friend WithEvents Title4 As System.Windows.Forms.Label
+    Friend WithEvents Fuel1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Fuel2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Fuel3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Fuel4 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Fuel5 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Fuel6 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Driver1 As System.Windows.Forms.Label
+    Friend WithEvents Driver4 As System.Windows.Forms.Label
+    Friend WithEvents Driver5 As System.Windows.Forms.Label
+    Friend WithEvents Driver6 As System.Windows.Forms.Label
+    Friend WithEvents Car1 As System.Windows.Forms.Label
+    Friend WithEvents Car2 As System.Windows.Forms.Label
+    Friend WithEvents Car3 As System.Windows.Forms.Label
+    Friend WithEvents Car4 As System.Windows.Forms.Label
+    Friend WithEvents Car5 As System.Windows.Forms.Label
+    Friend WithEvents Car6 As System.Windows.Forms.Label
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents Delay1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Delay2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Delay3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Delay4 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Delay5 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Delay6 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Title5 As System.Windows.Forms.Label
+    Friend WithEvents Title6 As System.Windows.Forms.Label
+    Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NumericUpDown2 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NumericUpDown3 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NumericUpDown4 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NumericUpDown5 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents NumericUpDown6 As System.Windows.Forms.NumericUpDown
+    Friend WithEvents LapTimePage As System.Windows.Forms.TabPage
+    Friend WithEvents MaxMinPage As System.Windows.Forms.TabPage
+    Friend WithEvents DurationPage As System.Windows.Forms.TabPage
+    Friend WithEvents FuelUsagePage As System.Windows.Forms.TabPage
+    Friend WithEvents FuelLevelPage As System.Windows.Forms.TabPage
+    Friend WithEvents PenaltiesPage As System.Windows.Forms.TabPage
+    Friend WithEvents Graph6 As ZedGraph.ZedGraphControl
+    Friend WithEvents PictureBox As System.Windows.Forms.PictureBox
+    Friend WithEvents ShowRow As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents Track As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ResultDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Position As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Driver As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Laps As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Controller As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents RaceManagerMenu As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DuplicateMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeleteMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RerunMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TrackSource As System.Windows.Forms.BindingSource
 
 End Class

@@ -14,7 +14,7 @@ Public Class frmThrottles
         MyBase.Hide()
     End Sub ' Hide
 
-    Public Shadows Sub Show()
+    Public Overloads Sub Show()
         If pLastDockState = WeifenLuo.WinFormsUI.Docking.DockState.Unknown Then
 
             ' Used only on the first Show, before any Hide has saved a state.

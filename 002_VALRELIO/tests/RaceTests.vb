@@ -1,0 +1,84 @@
+Public Class RaceTests
+    ' A lap report for cars 1 and 3 counts a lap on those two cars only.
+    <Fact>
+    Public Sub LapReportCountsOnItsOwnCars()
+        Open()
+        Try
+            MyRace.Status = Race.StatusValues.FreePractice
+            Report(0, 0, 5D)
+            Report(6D, 0, 11D)
+            Report(12D)
+            Assert.Equal({1, -1, 1, -1, -1, -1}, MyCars.Cast(Of Car).Select(Function(c) c.LapCount).ToArray())
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' A timed race stops running when the timer window's clock has counted down to zero.
+    <Fact>
+    Public Sub TimedRaceEndsWhenTheClockRunsOut()
+        Open()
+        Try
+            MyRace.Type = Race.TypeValues.Qualify
+            MyRace.Duration = 1
+            MyRace.Status = Race.StatusValues.Running
+            MyRace.RaceTimer.Time = TimeSpan.FromMilliseconds(300)
+            Assert.True(MyRace.IsRunning)
+            WaitFor(Function() MyRace.Status <> Race.StatusValues.Running, 3)
+            Assert.Equal(Race.StatusValues.Ending, MyRace.Status)
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' A throttle's track-call button pauses the race; a second press resumes it after the restart wait.
+    <Fact>
+    Public Sub TrackCallButtonPausesAndResumes()
+        Open()
+        Try
+            MySettings.TrackCallDelay = 0
+            MyRace.Type = Race.TypeValues.GrandPrix
+            MyRace.Duration = 10
+            MyRace.Status = Race.StatusValues.Running
+            Dim c As Car = MyCars(2)
+            c.AddLap(1D)
+            c.Throttle.SwitchButton = Throttle.SwitchButtonType.TrackCall
+            c.Throttle.SwitchValue = True
+            Assert.True(MyRace.TrackCall)
+            c.Throttle.SwitchValue = False
+            c.Throttle.SwitchValue = True
+            WaitFor(Function() Not MyRace.TrackCall, 6)
+            Assert.False(MyRace.TrackCall)
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' The program's objects, and frmMain's handle, to which track events are marshalled.
+    Private Sub Open()
+        Globals.CreateObjects()
+        Dim h As IntPtr = Global.VALRELIO.My.MyProject.Forms.frmMain.Handle
+    End Sub
+
+    Private Sub Close()
+        Global.VALRELIO.My.MyProject.Forms.frmMain.Dispose()
+        MyPacers.KillWorker()
+    End Sub
+
+    ' Hands one lap report (times of cars 1, 2, ...) to the program as the powerbase worker does.
+    Private Sub Report(ParamArray times() As Decimal)
+        Dim d As New PBData
+        times.CopyTo(d.Times, 0)
+        Dim q = GetType(Powerbase).GetField("ReadQueue", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(MyPB)
+        q.Produce(d)
+        EventHandlers.PBDataReceived()
+    End Sub
+
+    Private Sub WaitFor(done As Func(Of Boolean), seconds As Integer)
+        Dim t As DateTime = Now.AddSeconds(seconds)
+        While Not done() AndAlso Now < t
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+End Class
