@@ -6,6 +6,9 @@ bin="$here/002_VALRELIO/src/bin/Debug/net48"
 # Windows always has the per-user application-data folder that the licence dialog writes to.
 mkdir -p "$HOME/.local/share"
 export MONO_IOMAP=all
+# Help > Website and Help > Index go to the stand-in browser and help viewer (see README).
+export PATH="$here/stubs/browser:$PATH"
+export MONO_HELP_VIEWER="$here/stubs/helpviewer/helpviewer"
 # Lets Mono's SerialPort open the device simulators' pseudo-terminals (stubs/native/ptyshim.c).
 export LD_PRELOAD="$bin/libptyshim.so${LD_PRELOAD:+:$LD_PRELOAD}"
 cd "$bin" || exit 1

@@ -377,7 +377,7 @@ Public Class Race
     Public ReadOnly Property RaceLeader() As Car
         Get
             If pCarsOrder.Count > 0 Then
-                Return pCarsOrder(0)
+                Return pCarsOrder.Item(0)
             Else
                 Return Nothing
             End If

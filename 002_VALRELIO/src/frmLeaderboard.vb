@@ -95,13 +95,13 @@ Public Class frmLeaderboard
                         ' In free practice the qualify gap is used whatever the race type. Race
                         ' types not listed leave the gap as it was.
                         If MyRace.Status = Race.StatusValues.FreePractice Then
-                            _Car.Instruments.DiffTime.Value = CDbl(_Car.QualifyDifference(MyRace.CarsOrder(_Position - 1)))
+                            _Car.Instruments.DiffTime.Value = CDbl(_Car.QualifyDifference(MyRace.CarsOrder.Item(_Position - 1)))
                         Else
                             Select Case MyRace.Type
                                 Case Race.TypeValues.GrandPrix, Race.TypeValues.Endurance, Race.TypeValues.Pursuit
-                                    _Car.Instruments.DiffTime.Value = CDbl(_Car.RaceDifference(MyRace.CarsOrder(_Position - 1)))
+                                    _Car.Instruments.DiffTime.Value = CDbl(_Car.RaceDifference(MyRace.CarsOrder.Item(_Position - 1)))
                                 Case Race.TypeValues.Qualify
-                                    _Car.Instruments.DiffTime.Value = CDbl(_Car.QualifyDifference(MyRace.CarsOrder(_Position - 1)))
+                                    _Car.Instruments.DiffTime.Value = CDbl(_Car.QualifyDifference(MyRace.CarsOrder.Item(_Position - 1)))
                             End Select
                         End If
                     End If

@@ -39,6 +39,7 @@ Public Class RaceTests
             MySettings.TrackCallDelay = 0
             MyRace.Type = Race.TypeValues.GrandPrix
             MyRace.Duration = 10
+            MyRace.Status = Race.StatusValues.Starting
             MyRace.Status = Race.StatusValues.Running
             Dim c As Car = MyCars(2)
             c.AddLap(1D)
@@ -57,7 +58,7 @@ Public Class RaceTests
     ' The program's objects, and frmMain's handle, to which track events are marshalled.
     Private Sub Open()
         Globals.CreateObjects()
-        Dim h As IntPtr = Global.VALRELIO.My.MyProject.Forms.frmMain.Handle
+        Global.VALRELIO.My.MyProject.Forms.frmMain.Show()
     End Sub
 
     Private Sub Close()
