@@ -152,6 +152,8 @@ Module Globals
         AddHandler MyScorpiusLocatorIF.LocatorDataReceived, AddressOf EventHandlers.LocatorDataReceived
         AddHandler MyPit.DataReceived, AddressOf EventHandlers.PitDataReceived
         AddHandler MyRace.RaceDataChanged, AddressOf frmLeaderboard.UpdateDisplay
+        AddHandler MyRace.RaceStatusChanged, AddressOf frmRaceManager.RaceStatusChanged
+        AddHandler MyRace.TrackCallStatusChanged, AddressOf frmRaceManager.UpdateRaceButtons
     End Sub
 
     Public Sub DisposeObjects()

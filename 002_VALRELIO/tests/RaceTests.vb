@@ -55,10 +55,14 @@ Public Class RaceTests
         End Try
     End Sub
 
-    ' The program's objects, and frmMain's handle, to which track events are marshalled.
+    ' The program's objects, and frmMain, to which track events are marshalled: Mono lists a form
+    ' in OpenForms only once it is shown, so it is listed here without running its Load.
     Private Sub Open()
         Globals.CreateObjects()
-        Global.VALRELIO.My.MyProject.Forms.frmMain.Show()
+        Sounds.InitSound()
+        Dim f As frmMain = Global.VALRELIO.My.MyProject.Forms.frmMain
+        Dim h As IntPtr = f.Handle
+        GetType(Application).GetMethod("AddForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {f})
     End Sub
 
     Private Sub Close()
