@@ -14,6 +14,44 @@ Public Class RaceTests
         End Try
     End Sub
 
+    ' A Grand Prix of 2 laps started from the race manager ends, and its results are saved and shown.
+    <Fact>
+    Public Sub GrandPrixOfTwoLapsEndsAndIsSaved()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "race-" & Guid.NewGuid.ToString & ".db3")
+        Dim db As Database = TestDB.Create(file)
+        Dim cmd = db.Connection.CreateCommand
+        cmd.CommandText = "INSERT INTO Series (SeriesID, Name) VALUES (1, 'S'); INSERT INTO Event VALUES (1, 1, 'E');" &
+            "INSERT INTO Race (RaceID, EventID, Name, Mode, Duration) VALUES (1, 1, 'GP', 1, 2);" &
+            "INSERT INTO Car (CarID, Name) VALUES (1, 'C1'), (2, 'C2'); INSERT INTO Driver (DriverID, Name) VALUES (1, 'Ann'), (2, 'Bob');" &
+            "INSERT INTO Entry (RaceID, ControllerID, DriverID, CarID, StartFuel, StartDelay) VALUES (1, 1, 1, 1, 100, 0), (1, 3, 2, 2, 100, 0)"
+        cmd.ExecuteNonQuery()
+        db.Close()
+        db.Pacers.KillWorker()
+        Open()
+        Try
+            MyDB.Open(file)
+            Dim frmRaceManager As frmRaceManager = Global.VALRELIO.My.MyProject.Forms.frmRaceManager
+            frmRaceManager.RefreshTree()
+            frmRaceManager.RaceTree.SelectedNode = frmRaceManager.RaceTree.Root.FindChildNodeByTag(Of RaceTreeNode)("R1")
+            frmRaceManager.RaceStartButton.PerformClick()
+            Assert.Equal(Race.StatusValues.Starting, MyRace.Status)
+            Assert.Equal("Bob", MyCars(3).DriverName)
+            WaitFor(Function() MyRace.Status = Race.StatusValues.Running, 8)
+            Report(1D, 0, 1.5D)
+            Report(5D, 0, 5.5D)
+            Report(9D, 0, 9.5D)
+            WaitFor(Function() MyRace.Status = Race.StatusValues.Ended, 8)
+            Assert.Equal(Race.StatusValues.Ended, MyRace.Status)
+            cmd = MyDB.Connection.CreateCommand
+            cmd.CommandText = "SELECT (SELECT HasRun FROM Race WHERE RaceID = 1) || ' ' || (SELECT group_concat(ControllerID || ':' || FinishPosition) FROM Entry) || ' ' || (SELECT COUNT(*) FROM Lap)"
+            Assert.Equal("1 1:1,3:2 4", cmd.ExecuteScalar())
+            Assert.Equal(2, frmRaceManager.ResultGrid.Rows.Count)
+        Finally
+            MyDB.Close()
+            Close()
+        End Try
+    End Sub
+
     ' A timed race stops running when the timer window's clock has counted down to zero.
     <Fact>
     Public Sub TimedRaceEndsWhenTheClockRunsOut()
@@ -55,11 +93,12 @@ Public Class RaceTests
         End Try
     End Sub
 
-    ' The program's objects, and frmMain, to which track events are marshalled: Mono lists a form
-    ' in OpenForms only once it is shown, so it is listed here without running its Load.
+    ' The program's objects on a C7042 powerbase, and frmMain, to which track events are marshalled:
+    ' Mono lists a form in OpenForms only once it is shown, so it is listed here without its Load.
     Private Sub Open()
         Globals.CreateObjects()
         Sounds.InitSound()
+        MyPB.PBType = Powerbase.PowerbaseType.C7042
         Dim f As frmMain = Global.VALRELIO.My.MyProject.Forms.frmMain
         Dim h As IntPtr = f.Handle
         GetType(Application).GetMethod("AddForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {f})

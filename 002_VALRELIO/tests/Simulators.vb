@@ -1,5 +1,6 @@
 ''' <summary>
 ''' Starts a device simulator from stubs/ with python3 and waits for its first line that starts with ready.
+''' timeout ends it if the test run itself dies; its output is drained here, so it holds none of the caller's pipes.
 ''' </summary>
 Module Simulators
     Function RepoRoot() As String
@@ -13,13 +14,15 @@ Module Simulators
     Function Start(script As String, args As String, ready As String) As Process
         Dim seen As New Threading.ManualResetEventSlim
         Dim p As New Process
-        p.StartInfo = New ProcessStartInfo("python3", """" & Path.Combine(RepoRoot(), script) & """ " & args)
+        p.StartInfo = New ProcessStartInfo("timeout", "60 python3 """ & Path.Combine(RepoRoot(), script) & """ " & args)
         p.StartInfo.UseShellExecute = False
         p.StartInfo.RedirectStandardInput = True
         p.StartInfo.RedirectStandardOutput = True
+        p.StartInfo.RedirectStandardError = True
         AddHandler p.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.StartsWith(ready) Then seen.Set()
         p.Start()
         p.BeginOutputReadLine()
+        p.BeginErrorReadLine()
         If Not seen.Wait(5000) Then
             [Stop](p, "")
             Throw New TimeoutException(script & " did not start")
