@@ -56,6 +56,7 @@ Partial Class frmTimer
         Me.RaceTimer.BackColor = System.Drawing.Color.Black
         Me.RaceTimer.Dock = System.Windows.Forms.DockStyle.Fill
         Me.RaceTimer.Name = "RaceTimer"
+        Me.RaceTimer.SegmentWidth = 8
         '
         'Amber2
         '
