@@ -6,6 +6,7 @@ Public Class TreeTests
         RaceManagerTests.OpenDB({"INSERT INTO CAR(NAME) VALUES('Red')", "INSERT INTO DRIVER(NAME) VALUES('Ann')", "INSERT INTO TRACK(NAME) VALUES('Oval')"})
         Dim rm As frmRaceManager = VALRELIO.My.MyProject.Forms.frmRaceManager
         Try
+            rm.RefreshTree()
             Dim ev As New RaceTreeNode(RaceTreeNode.NodeTypes.EventType, 7, "Event")
             rm.RaceTree.Root.Nodes.Add(New RaceTreeNode(RaceTreeNode.NodeTypes.SeriesType, 1, "Series"))
             rm.RaceTree.Root.Nodes(0).Nodes.Add(ev)
