@@ -95,12 +95,15 @@ Public Class RaceTests
 
     ' The program's objects on a C7042 powerbase, and frmMain, to which track events are marshalled:
     ' Mono lists a form in OpenForms only once it is shown, so it is listed here without its Load.
+    ' Mono runs a timer only if its thread had a window when it started, so frmMain's handle comes
+    ' first and the timer window, whose clock timer starts with it, is made anew after it.
     Private Sub Open()
+        Dim f As frmMain = Global.VALRELIO.My.MyProject.Forms.frmMain
+        Dim h As IntPtr = f.Handle
+        Global.VALRELIO.My.MyProject.Forms.frmTimer = Nothing
         Globals.CreateObjects()
         Sounds.InitSound()
         MyPB.PBType = Powerbase.PowerbaseType.C7042
-        Dim f As frmMain = Global.VALRELIO.My.MyProject.Forms.frmMain
-        Dim h As IntPtr = f.Handle
         GetType(Application).GetMethod("AddForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {f})
     End Sub
 
