@@ -69,12 +69,10 @@ Public Class frmDrivers
         If (MyDB.IsOpen) Then
             DriverSource.DataSource = MyDB.DriverTable
             DriverSource.DataMember = MyDB.DriverTable.TableName
-            ' Mono matches sort and display names case-sensitively, so the column's own spelling
-            ' ("Name" in the schema script) is used.
-            DriverSource.Sort = MyDB.DriverTable.Columns("NAME").ColumnName
+            DriverSource.Sort = "NAME"
             DriverSource.MoveFirst()
             DriverList.DataSource = DriverSource
-            DriverList.DisplayMember = DriverSource.Sort
+            DriverList.DisplayMember = "NAME"
             DriverSource.ResetBindings(True)
         Else
             DriverSource.Sort = ""

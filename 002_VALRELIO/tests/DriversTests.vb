@@ -3,14 +3,13 @@ Public Class DriversTests
     ' tick reaches the Driver row in the file.
     <Fact>
     Public Sub AddedDriverEditsReachTheFile()
-        Dim file As String = Nothing
-        Dim f As frmDrivers = OpenDrivers(file)
+        Dim f As frmDrivers = OpenDrivers()
         Try
             f.AddButton.PerformClick()
             f.DriverName.Text = "Ann"
             f.DriverPaceCar.Checked = True
             MyDB.Save()
-            Using conn As New System.Data.SQLite.SQLiteConnection("Data Source=" & file)
+            Using conn As New System.Data.SQLite.SQLiteConnection("Data Source=" & MyDB.Connection.FileName)
                 conn.Open()
                 Dim cmd = conn.CreateCommand
                 cmd.CommandText = "SELECT NAME, PACECAR FROM DRIVER"
@@ -22,15 +21,14 @@ Public Class DriversTests
                 End Using
             End Using
         Finally
-            CloseDrivers(f)
+            RaceManagerTests.CloseDB(f)
         End Try
     End Sub
 
     ' A driver already loaded into a live car with LoadDriver follows edits made in the window.
     <Fact>
     Public Sub LoadedDriverTakesTheEdits()
-        Dim file As String = Nothing
-        Dim f As frmDrivers = OpenDrivers(file)
+        Dim f As frmDrivers = OpenDrivers()
         Try
             f.AddButton.PerformClick()
             MyDB.LoadDriver(MyCars(1), CInt(f.DriverSource.Current("DRIVERID")))
@@ -42,23 +40,14 @@ Public Class DriversTests
             Assert.True(MyCars(1).PaceCar)
             Assert.Equal(63, MyCars(1).PaceCarSpeed)
         Finally
-            CloseDrivers(f)
+            RaceManagerTests.CloseDB(f)
         End Try
     End Sub
 
-    Private Function OpenDrivers(ByRef file As String) As frmDrivers
-        Globals.CreateObjects()
-        file = Path.Combine(Path.GetTempPath(), "drivers-" & Guid.NewGuid.ToString & ".db3")
-        Globals.MyDB = TestDB.Create(file)
+    Private Function OpenDrivers() As frmDrivers
+        RaceManagerTests.OpenDB({})
         Dim f As New frmDrivers
         f.Visible = True    ' Load binds the list to MyDB.DriverTable.
         Return f
     End Function
-
-    Private Sub CloseDrivers(f As frmDrivers)
-        f.Dispose()
-        MyDB.Close()
-        MyDB.Pacers.KillWorker()
-        MyPacers.KillWorker()
-    End Sub
 End Class
