@@ -352,7 +352,7 @@ Partial Class frmMain
         '
         Me.ToolStripSFPortList.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ToolStripSFPortList.Name = "ToolStripSFPortList"
-        Me.ToolStripSFPortList.Size = New System.Drawing.Size(75, 25)
+        Me.ToolStripSFPortList.Size = New System.Drawing.Size(110, 25)
         '
         'ToolStripDropDownButton2
         '
@@ -429,7 +429,7 @@ Partial Class frmMain
         '
         Me.ToolStripPLPortList.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ToolStripPLPortList.Name = "ToolStripPLPortList"
-        Me.ToolStripPLPortList.Size = New System.Drawing.Size(75, 25)
+        Me.ToolStripPLPortList.Size = New System.Drawing.Size(110, 25)
         '
         'ToolStripDropDownButton1
         '

@@ -1019,7 +1019,7 @@ Partial Class frmOptions
         Me.LightPort.FormattingEnabled = True
         Me.LightPort.Location = New System.Drawing.Point(98, 51)
         Me.LightPort.Name = "LightPort"
-        Me.LightPort.Size = New System.Drawing.Size(69, 21)
+        Me.LightPort.Size = New System.Drawing.Size(100, 21)
         Me.LightPort.TabIndex = 23
         '
         'Label69
@@ -1869,7 +1869,7 @@ Partial Class frmOptions
         Me.LapTowerPort.FormattingEnabled = True
         Me.LapTowerPort.Location = New System.Drawing.Point(121, 230)
         Me.LapTowerPort.Name = "LapTowerPort"
-        Me.LapTowerPort.Size = New System.Drawing.Size(68, 21)
+        Me.LapTowerPort.Size = New System.Drawing.Size(100, 21)
         Me.LapTowerPort.TabIndex = 107
         '
         'Label17
@@ -1926,7 +1926,7 @@ Partial Class frmOptions
         Me.ScorpiusPort.FormattingEnabled = True
         Me.ScorpiusPort.Location = New System.Drawing.Point(121, 137)
         Me.ScorpiusPort.Name = "ScorpiusPort"
-        Me.ScorpiusPort.Size = New System.Drawing.Size(68, 21)
+        Me.ScorpiusPort.Size = New System.Drawing.Size(100, 21)
         Me.ScorpiusPort.TabIndex = 101
         '
         'Label12
@@ -1971,15 +1971,15 @@ Partial Class frmOptions
         '
         Me.ScorpiusLocatorPort.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ScorpiusLocatorPort.FormattingEnabled = True
-        Me.ScorpiusLocatorPort.Location = New System.Drawing.Point(266, 137)
+        Me.ScorpiusLocatorPort.Location = New System.Drawing.Point(298, 137)
         Me.ScorpiusLocatorPort.Name = "ScorpiusLocatorPort"
-        Me.ScorpiusLocatorPort.Size = New System.Drawing.Size(68, 21)
+        Me.ScorpiusLocatorPort.Size = New System.Drawing.Size(100, 21)
         Me.ScorpiusLocatorPort.TabIndex = 111
         '
         'Label73
         '
         Me.Label73.AutoSize = True
-        Me.Label73.Location = New System.Drawing.Point(195, 140)
+        Me.Label73.Location = New System.Drawing.Point(227, 140)
         Me.Label73.Name = "Label73"
         Me.Label73.Size = New System.Drawing.Size(65, 13)
         Me.Label73.TabIndex = 112
