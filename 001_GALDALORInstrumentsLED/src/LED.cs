@@ -1,14 +1,15 @@
 // LED: a custom-drawn row of lamps; Value lamps are lit, counted from index 0 (left, or bottom when vertical).
-using System;
-using System.Collections.Generic;
-using System.ComponentModel;
-using System.Drawing;
-using System.Drawing.Drawing2D;
-using System.Windows.Forms;
-using GALDALOR.Instruments.Common;
-
 namespace GALDALOR.Instruments.LED
 {
+    using System;
+    using System.Collections.Generic;
+    using System.ComponentModel;
+    using System.Drawing;
+    using System.Drawing.Drawing2D;
+    using System.Windows.Forms;
+    using GALDALOR.Instruments.Common;
+
+    /// <summary>A named lamp style: its on and off colours and its shape.</summary>
     public class LEDStyle
     {
         private readonly Control owner;
@@ -29,10 +30,14 @@ namespace GALDALOR.Instruments.LED
         /// <summary>Outline as x,y pairs in 0..1 of the lamp area, y pointing up.</summary>
         internal PointF[] CustomPoints { get; private set; }
 
+        /// <summary>The colour of a lit lamp.</summary>
         public Color OnColor { get { return onColor; } set { onColor = value; Changed(); } }
+        /// <summary>The colour of an unlit lamp.</summary>
         public Color OffColor { get { return offColor; } set { offColor = value; Changed(); } }
+        /// <summary>The shape the lamp is drawn in.</summary>
         public LEDShapeStyle ShapeStyle { get { return shapeStyle; } set { shapeStyle = value; Changed(); } }
 
+        /// <summary>Sets the CustomShape outline from x,y pairs in 0..1 of the lamp area.</summary>
         public void SetCustomShape(float[] points)
         {
             var list = new PointF[points.Length / 2];
@@ -47,6 +52,7 @@ namespace GALDALOR.Instruments.LED
         }
     }
 
+    /// <summary>The lamp styles of an LED control.</summary>
     public class LEDStyleCollection
     {
         private readonly Control owner;
@@ -54,6 +60,7 @@ namespace GALDALOR.Instruments.LED
 
         internal LEDStyleCollection(Control owner) { this.owner = owner; }
 
+        /// <summary>The style at index, in order of creation.</summary>
         public LEDStyle this[int index] { get { return styles[index]; } }
 
         internal int Count { get { return styles.Count; } }
@@ -79,6 +86,7 @@ namespace GALDALOR.Instruments.LED
 
         internal LEDItemCollection(Control owner) { this.owner = owner; }
 
+        /// <summary>Gives the lamp at index the named style.</summary>
         public void UpdateItem(int index, string styleName)
         {
             while (names.Count <= index) names.Add(null);
@@ -92,9 +100,12 @@ namespace GALDALOR.Instruments.LED
         }
     }
 
+    /// <summary>A row of lamps, of which the first Value are lit.</summary>
     [DefaultEvent("Change")]
     public class LED : Control, ISupportInitialize
     {
+        #region Fields
+
         private static readonly LEDStyle DefaultStyle = new LEDStyle(null, null, Color.Red, Color.DarkRed, LEDShapeStyle.Round);
 
         private int numLeds = 1, value, borderWidth;
@@ -104,6 +115,11 @@ namespace GALDALOR.Instruments.LED
         private SmoothingMode smoothingMode;
         private bool initializing, dragging;
 
+        #endregion
+
+        #region Constructor
+
+        /// <summary>Creates a single lamp with no styles.</summary>
         public LED()
         {
             SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
@@ -112,19 +128,41 @@ namespace GALDALOR.Instruments.LED
             BackPicture = new Picture(this);
         }
 
+        #endregion
+
+        #region Events
+
+        /// <summary>Raised when the mouse button is released after changing the value with the mouse.</summary>
         [Category("Action"), Description("Occurs when the mouse button is released after changing the value with the mouse.")]
         public event EventHandler Change;
 
+        #endregion
+
+        #region Public Properties
+
         protected override Size DefaultSize { get { return new Size(16, 16); } }
 
+        /// <summary>The lamp styles.</summary>
+        [Category("Appearance"), Description("The styles the lamps are drawn in.")]
         public LEDStyleCollection Styles { get; private set; }
+        /// <summary>The style of each lamp.</summary>
+        [Category("Appearance"), Description("The style name of each lamp.")]
         public LEDItemCollection LEDs { get; private set; }
+        /// <summary>The image drawn behind the lamps.</summary>
+        [Category("Appearance"), Description("The image object used to render the background of the control.")]
         public Picture BackPicture { get; private set; }
+        /// <summary>The images the designers saved with the control.</summary>
+        [Category("Appearance"), Description("The image collection of the control.")]
         public ImageCollection Images { get; set; }
+        /// <summary>Whether the mouse changes the value.</summary>
+        [Category("Behavior"), Description("Enables value changes with mouse input.")]
         public bool MouseControl { get; set; }
+        /// <summary>How the mouse changes the value.</summary>
+        [Category("Behavior"), Description("Normal lights the lamps up to the one clicked; Toggle switches between 0 and 1.")]
         public LEDMode Mode { get; set; }
 
         /// <summary>Outside BeginInit/EndInit, a new count keeps each lamp's size: the row grows or shrinks.</summary>
+        [Category("Appearance"), Description("The number of lamps.")]
         public int NumLeds
         {
             get { return numLeds; }
@@ -142,17 +180,38 @@ namespace GALDALOR.Instruments.LED
         }
 
         /// <summary>Setting the value in code raises no event; only the mouse raises Change.</summary>
+        [Category("Appearance"), Description("The number of lit lamps.")]
         public int Value { get { return value; } set { this.value = value; Invalidate(); } }
 
+        /// <summary>Whether the lamps run left to right or bottom to top.</summary>
+        [Category("Appearance"), Description("The direction in which the lamps run.")]
         public DisplayOrientation Orientation { get { return orientation; } set { orientation = value; Invalidate(); } }
+        /// <summary>The border's line style.</summary>
+        [Category("Appearance"), Description("The line style used to render the outline of the object.")]
         public BevelTypeEnum BorderType { get { return borderType; } set { borderType = value; Invalidate(); } }
+        /// <summary>The border's colour.</summary>
+        [Category("Appearance"), Description("The border color.")]
         public Color BorderColor { get { return borderColor; } set { borderColor = value; Invalidate(); } }
+        /// <summary>The border's width in pixels; 0 draws none.</summary>
+        [Category("Appearance"), Description("The border width.")]
         public int BorderWidth { get { return borderWidth; } set { borderWidth = Math.Max(0, value); Invalidate(); } }
+        /// <summary>The rendering quality.</summary>
+        [Category("Appearance"), Description("The rendering quality for this control.")]
         public SmoothingMode SmoothingMode { get { return smoothingMode; } set { smoothingMode = value; Invalidate(); } }
 
+        #endregion
+
+        #region ISupportInitialize Members
+
+        /// <summary>Starts initialisation: NumLeds changes leave the size alone until EndInit.</summary>
         public void BeginInit() { initializing = true; }
 
+        /// <summary>Ends initialisation and repaints.</summary>
         public void EndInit() { initializing = false; Invalidate(); }
+
+        #endregion
+
+        #region Layout and painting
 
         internal LEDStyle StyleOf(int index)
         {
@@ -262,6 +321,10 @@ namespace GALDALOR.Instruments.LED
             }
         }
 
+        #endregion
+
+        #region Mouse handling
+
         protected override void OnMouseDown(MouseEventArgs e)
         {
             base.OnMouseDown(e);
@@ -284,7 +347,9 @@ namespace GALDALOR.Instruments.LED
             if (!MouseControl || e.Button != MouseButtons.Left) return;
             dragging = false;
             if (Mode == LEDMode.Toggle) Value = value == 0 ? 1 : 0;
-            Change?.Invoke(this, EventArgs.Empty);
+            if (Change != null) Change(this, EventArgs.Empty);
         }
+
+        #endregion
     }
 }

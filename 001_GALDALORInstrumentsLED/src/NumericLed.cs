@@ -1,16 +1,20 @@
 // NumericLed: a value shown as seven-segment digits; LEDCountdownClock: a countdown shown the same way.
-using System;
-using System.Collections.Generic;
-using System.Diagnostics;
-using System.Drawing;
-using System.Drawing.Drawing2D;
-using System.Globalization;
-using System.Windows.Forms;
-
 namespace GALDALOR.Instruments.NumericLed
 {
+    using System;
+    using System.Collections.Generic;
+    using System.ComponentModel;
+    using System.Diagnostics;
+    using System.Drawing;
+    using System.Drawing.Drawing2D;
+    using System.Globalization;
+    using System.Windows.Forms;
+
+    /// <summary>A number shown as seven-segment digits.</summary>
     public class NumericLed : Control
     {
+        #region Fields
+
         // Segments a (top), b, c, d, e, f (clockwise), g (middle), as bits 0..6.
         private static readonly Dictionary<char, int> Glyphs = new Dictionary<char, int> {
             { '0', 0x3F }, { '1', 0x06 }, { '2', 0x5B }, { '3', 0x4F }, { '4', 0x66 }, { '5', 0x6D },
@@ -23,27 +27,56 @@ namespace GALDALOR.Instruments.NumericLed
         private Image backPicture;
         private SmoothingMode smoothingMode;
 
+        #endregion
+
+        #region Constructor
+
+        /// <summary>Creates a six-digit display showing 0.</summary>
         public NumericLed()
         {
             SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.UserPaint, true);
         }
 
+        #endregion
+
+        #region Public Properties
+
         protected override Size DefaultSize { get { return new Size(150, 50); } }
 
+        /// <summary>The number shown.</summary>
+        [Category("Appearance"), Description("The value shown.")]
         public double Value { get { return value; } set { this.value = value; Invalidate(); } }
         /// <summary>Number of digit cells; a minus sign takes one, a decimal point none.</summary>
+        [Category("Appearance"), Description("The number of digits.")]
         public int Digits { get { return digits; } set { digits = Math.Max(1, value); Invalidate(); } }
+        /// <summary>The number of decimal places.</summary>
+        [Category("Appearance"), Description("The number of decimal places.")]
         public int Decimals { get { return decimals; } set { decimals = Math.Max(0, value); Invalidate(); } }
         /// <summary>True: always Decimals places. False: trailing zeros of the decimals are dropped.</summary>
+        [Category("Appearance"), Description("Always shows all decimal places, trailing zeros included.")]
         public bool FixedDecimal { get { return fixedDecimal; } set { fixedDecimal = value; Invalidate(); } }
+        /// <summary>The colour of a lit segment.</summary>
+        [Category("Appearance"), Description("The 'ON' color of the segments.")]
         public Color OnColor { get { return onColor; } set { onColor = value; Invalidate(); } }
+        /// <summary>The colour of an unlit segment.</summary>
+        [Category("Appearance"), Description("The 'OFF' color of the segments.")]
         public Color OffColor { get { return offColor; } set { offColor = value; Invalidate(); } }
+        /// <summary>The image drawn behind the digits.</summary>
+        [Category("Appearance"), Description("The image object used to render the background of the control.")]
         public Image BackPicture { get { return backPicture; } set { backPicture = value; Invalidate(); } }
         /// <summary>Segment thickness in pixels.</summary>
+        [Category("Appearance"), Description("The segment thickness in pixels.")]
         public int SegmentWidth { get { return segmentWidth; } set { segmentWidth = Math.Max(1, value); Invalidate(); } }
         /// <summary>Gap in pixels between digit cells and around them.</summary>
+        [Category("Appearance"), Description("The gap in pixels between digits.")]
         public int Spacing { get { return spacing; } set { spacing = Math.Max(0, value); Invalidate(); } }
+        /// <summary>The rendering quality.</summary>
+        [Category("Appearance"), Description("The rendering quality for this control.")]
         public SmoothingMode SmoothingMode { get { return smoothingMode; } set { smoothingMode = value; Invalidate(); } }
+
+        #endregion
+
+        #region Formatting and painting
 
         /// <summary>
         /// The text shown, right-aligned in Digits cells. A value that does not fit shows a dash in
@@ -121,28 +154,54 @@ namespace GALDALOR.Instruments.NumericLed
             return new[] { new PointF(xa, ya), new PointF(xa + h, ya + h), new PointF(xa + h, yb - h),
                            new PointF(xa, yb), new PointF(xa - h, yb - h), new PointF(xa - h, ya + h) };
         }
+
+        #endregion
     }
 
     /// <summary>Counts Time down to zero while Enabled, then stops (Enabled turns false).</summary>
     public class LEDCountdownClock : NumericLed
     {
+        #region Fields
+
         private readonly Timer timer = new Timer { Interval = 100 };
         private readonly Stopwatch watch = new Stopwatch();
         private TimeSpan time;
 
+        #endregion
+
+        #region Constructor, Dispose
+
+        /// <summary>Creates a stopped clock at zero.</summary>
         public LEDCountdownClock()
         {
             timer.Tick += (s, e) => { CountDown(watch.Elapsed); watch.Restart(); };
         }
 
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing) timer.Dispose();
+            base.Dispose(disposing);
+        }
+
+        #endregion
+
+        #region Public Properties
+
+        /// <summary>The time left; negative times count as zero.</summary>
+        [Category("Behavior"), Description("The time left on the clock.")]
         public TimeSpan Time { get { return time; } set { time = value < TimeSpan.Zero ? TimeSpan.Zero : value; Invalidate(); } }
 
         /// <summary>Runs the countdown; this hides Control.Enabled, so the display never greys out.</summary>
+        [Category("Behavior"), Description("Indicates whether the clock is counting down.")]
         public new bool Enabled
         {
             get { return timer.Enabled; }
             set { watch.Restart(); timer.Enabled = value; }
         }
+
+        #endregion
+
+        #region Counting
 
         internal void CountDown(TimeSpan elapsed)
         {
@@ -158,10 +217,6 @@ namespace GALDALOR.Instruments.NumericLed
                                      : string.Format("{0:00}:{1:00}", t.Minutes, t.Seconds);
         }
 
-        protected override void Dispose(bool disposing)
-        {
-            if (disposing) timer.Dispose();
-            base.Dispose(disposing);
-        }
+        #endregion
     }
 }
