@@ -692,10 +692,31 @@ Public Class frmMain
 
         UpdateApplication()
     End Sub
+    Private WithEvents Deployment As ApplicationDeployment
     Private Sub UpdateApplication()
-        ' Only a copy installed from an update location can update itself, and frmUpdateStatus
-        ' would then show the download. This copy was installed from its build folder.
-        MsgBox("This copy of VALRELIO was not installed from an update location, so it cannot update itself.", MsgBoxStyle.Information, "Check for updates")
+        If Not ApplicationDeployment.IsNetworkDeployed Then
+            MsgBox("This copy of VALRELIO was not installed from an update location, so it cannot update itself.", MsgBoxStyle.Information, "Check for updates")
+            Exit Sub
+        End If
+        Deployment = ApplicationDeployment.CurrentDeployment
+        If Not Deployment.CheckForUpdate() Then
+            MsgBox("There is no update: this is the latest version of VALRELIO.", MsgBoxStyle.Information, "Check for updates")
+        ElseIf MsgBox("A new version of VALRELIO is available. Update now?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Update available") = MsgBoxResult.Yes Then
+            frmUpdateStatus.ProgressBar.Value = 0
+            frmUpdateStatus.Show(Me)
+            Deployment.UpdateAsync()
+        End If
+    End Sub
+    Private Sub Deployment_UpdateProgressChanged(ByVal sender As Object, ByVal e As DeploymentProgressChangedEventArgs) Handles Deployment.UpdateProgressChanged
+        frmUpdateStatus.ProgressBar.Value = e.ProgressPercentage
+        frmUpdateStatus.DownloadStatus.Text = String.Format("{0:N0}K of {1:N0}K downloaded", e.BytesCompleted \ 1024, e.BytesTotal \ 1024)
+    End Sub
+    Private Sub Deployment_UpdateCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs) Handles Deployment.UpdateCompleted
+        If e.Error IsNot Nothing Then
+            MsgBox("The update failed: " & e.Error.Message, MsgBoxStyle.Exclamation, "Check for updates")
+        ElseIf MsgBox("VALRELIO has been updated. Restart now to use the new version?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Update complete") = MsgBoxResult.Yes Then
+            Application.Restart()
+        End If
     End Sub
 #End Region
 
