@@ -143,12 +143,14 @@ Partial Public Class frmCars
 
 #Region "CarList"
 
+    ' Where the mouse went down on a car; the drag starts once it leaves this box with the button held.
+    Private CarDragBox As Rectangle = Rectangle.Empty
+
     Private Sub CarList_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CarList.MouseDown
         Dim i As Integer
-        Dim DragResults As DragDropEffects
-        Dim s As String
         'If there are no items, do nothing; this avoids an error if the list is empty and the user clicks to drag.
 
+        CarDragBox = Rectangle.Empty
         If CarList.Items.Count > 0 Then
 
             'See what item they clicked on
@@ -161,14 +163,23 @@ Partial Public Class frmCars
                 ' Save runs before the selection moves so pending edits stay with the car that was
                 ' current.
                 CarList.SetSelected(i, True)
-
-                'Prefix the car ID of the car clicked with C
-                s = "C" & CarSource.Current("CARID")
-                ' The payload is "C" plus the car ID, e.g. "C12", offered only as a Link. A drop
-                ' target must accept Link and strip the prefix. This reads CarSource.Current, so
-                ' it relies on the selection having moved the binding source to item i.
-                DragResults = DoDragDrop(s, DragDropEffects.Link)
+                CarDragBox = New Rectangle(e.Location - New Size(SystemInformation.DragSize.Width \ 2, SystemInformation.DragSize.Height \ 2), SystemInformation.DragSize)
             End If
+        End If
+    End Sub
+
+    Private Sub CarList_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CarList.MouseMove
+        Dim DragResults As DragDropEffects
+        Dim s As String
+
+        If e.Button = MouseButtons.Left AndAlso Not CarDragBox.IsEmpty AndAlso Not CarDragBox.Contains(e.Location) Then
+            CarDragBox = Rectangle.Empty
+            'Prefix the car ID of the car clicked with C
+            s = "C" & CarSource.Current("CARID")
+            ' The payload is "C" plus the car ID, e.g. "C12", offered only as a Link. A drop
+            ' target must accept Link and strip the prefix. This reads CarSource.Current, so
+            ' it relies on the selection having moved the binding source to the clicked item.
+            DragResults = DoDragDrop(s, DragDropEffects.Link)
         End If
     End Sub
 
