@@ -254,7 +254,7 @@ Partial Public Class frmCars
     'which record is active...update the screen
     Private Sub CarSource_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs) Handles CarSource.ListChanged
         'update the screen based on which record is current
-        CarSource.Position = e.NewIndex
+        If CarSource.Count > 0 Then CarSource.Position = e.NewIndex
     End Sub
 
     Private Sub UpdateCarSettings()

@@ -290,7 +290,7 @@ Public Class frmDrivers
     End Sub
 
     Private Sub DriverSource_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs) Handles DriverSource.ListChanged
-        DriverSource.Position = e.NewIndex
+        If DriverSource.Count > 0 Then DriverSource.Position = e.NewIndex
     End Sub
 
     Private Sub UpdateDriverSettings()

@@ -334,7 +334,7 @@ Public Class frmLocators
     ''' </summary>
     Private Sub LocatorSource_ListChanged(sender As Object, e As System.ComponentModel.ListChangedEventArgs) Handles LocatorSource.ListChanged
 
-        LocatorSource.Position = e.NewIndex
+        If LocatorSource.Count > 0 Then LocatorSource.Position = e.NewIndex
 
     End Sub
     Private Sub UpdateLocatorSettings()

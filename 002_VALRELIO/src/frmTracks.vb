@@ -477,7 +477,7 @@ Public Class frmTracks
     Private Sub TrackSource_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs) Handles TrackSource.ListChanged
         ' Keeps the current row on whatever row just changed. After AddNew the new row becomes
         ' current, and after a rename re-sorts the list the selection follows the renamed track.
-        TrackSource.Position = e.NewIndex
+        If TrackSource.Count > 0 Then TrackSource.Position = e.NewIndex
     End Sub
 
 
