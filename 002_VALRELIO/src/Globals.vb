@@ -177,6 +177,7 @@ Module Globals
             MyScorpiusLocatorIF.Close()
         End If
         MyThrottleProcessor.Close()
+        MyTraceFile.Close()
     End Sub
 
     Public Function GetControlFromName(ByRef containerObj As Object, ByVal name As String) As Control

@@ -25,4 +25,15 @@ Public Class FileMenuTests
         End Try
     End Sub
 
+    ' Exit while File > Trace is still on: DisposeObjects closes the trace, so its last line is whole.
+    <Fact>
+    Public Sub ExitClosesARunningTrace()
+        Globals.CreateObjects()
+        Dim log As String = Path.GetTempFileName
+        MyTraceFile = New TraceFile
+        MyTraceFile.Open(log)
+        MyTraceFile.Hex("Write", {&HFF, &HD0, &HD9, &HFF}, 0, 4)
+        Globals.DisposeObjects()
+        Assert.Equal("Write: FF D0 D9 FF " & Environment.NewLine, File.ReadAllText(log))
+    End Sub
 End Class
