@@ -3,6 +3,7 @@
 
 Listens on a loopback TCP port (the InTheHand.Net stand-in connects there for the serial-port service) and
 registers "address name port" in the file named by VALRELIO_BLUETOOTH (default ~/.valrelio-bluetooth).
+The address defaults to 0011 and the name's CRC-32: throttles started with different names are two devices.
 Host commands: FF 08 p start streaming (p taken as ms between frames), FF 00 poll (reply FF T B),
 FF 06 recalibrate, FF 03 name.. 00 rename, FF 07 t idle timeout, FF 02 count duration pause buzzer.
 Stream frames: FF T B C, C = CRC-8 (polynomial 7) of T, B. T: bits 0-5 throttle, bit 6 lane change,
@@ -10,7 +11,7 @@ bit 7 brake button; B: bits 0-5 brake level, bit 6 clear = brake level is real, 
 Stdin: t N (throttle 0-63), b N (brake 0-63), l 0|1 (lane change), k 0|1 (brake button),
 s 0|1 (switch), x N (one stream frame with throttle N and a wrong CRC), q (quit).
 """
-import argparse, fcntl, os, select, socket, sys, threading, time
+import argparse, fcntl, os, select, socket, sys, threading, time, zlib
 
 state = {"t": 0, "b": 10, "l": 0, "k": 0, "s": 0, "bad": None}
 
@@ -106,13 +107,13 @@ def listen(server, args):
 
 def main():
     ap = argparse.ArgumentParser(description="Simulated Bluetooth throttle")
-    ap.add_argument("--address", default="001100000001", help="12 hex digits; 0011... shows as a throttle")
+    ap.add_argument("--address", help="12 hex digits; 0011... shows as a throttle (default: from the name)")
     ap.add_argument("--name", default="Throttle-Pro")
     ap.add_argument("--port", type=int, default=0, help="loopback port (0: any free one)")
     ap.add_argument("--poll", action="store_true", help="answer polls only, never stream")
     ap.add_argument("--file", default=os.environ.get("VALRELIO_BLUETOOTH") or os.path.expanduser("~/.valrelio-bluetooth"))
     args = ap.parse_args()
-    args.address = args.address.replace(":", "").upper()
+    args.address = (args.address or "0011%08X" % zlib.crc32(args.name.encode())).replace(":", "").upper()
     server = socket.socket()
     server.setsockopt(socket.SOL_SOCKET, socket.SO_REUSEADDR, 1)
     server.bind(("127.0.0.1", args.port))

@@ -3,10 +3,14 @@
 PitBase.vb, ScorpiusIF.vb, LapTower.vb, Lights.vb, BitHandling.vb): each device opens a pseudo-terminal,
 links its slave as /dev/ttyUSBn (or any path) and speaks the protocol as that code reads and writes it.
 Usage: sim.py [--no-auto] [--lap S] DEVICE[=N|=PATH] ...   DEVICE: c7042 pbpro pitpro c7030 scorpius laptower arduino
+Without --no-auto, handsets 1 and 2 drive steadily (Scorpius: handset 1, and car 1 passes sensor 1 every 5 s);
+pit hits come from `pit N` only. Each lap's length varies by about 0.5%, so laps at steady power differ by a
+few hundredths of a second.
 Commands on stdin, sent to every device or to one when prefixed by its name: see HELP."""
 import os, sys, tty, time, select, threading, random, struct, signal
 
-HELP = """h N L [B [S [F]]]  handset N level L (0-63; Scorpius 0-255 throttle, brake B, switch S, byte6 F); h N off
+HELP = """h N L [B [S [F]]]  handset N level L (0-63; Scorpius 0-255 throttle, brake B, switch S, byte6 F;
+                 C7042: B 1 brake, S 1 lane change); h N off
 lap N            car N crosses the line now          power on|off   track power (C7042)
 b BUTTON         C7042: start right up enter left down (pressed 0.3 s); PB Pro: start stop
 tc N             PB Pro track call: car 1-6, 7/8 general, 0 clears
@@ -66,7 +70,7 @@ class Port:
 
 
 class Cars:
-    """Six cars; speed follows power (0-63), a lap when the distance passes 1.0."""
+    """Six cars; speed follows power (0-63), a lap when the distance passes 1.0, give or take about 0.5%."""
     def __init__(self):
         self.dist, self.last, self.t = [0.0] * 7, [0] * 7, time.monotonic()
 
@@ -78,6 +82,7 @@ class Cars:
             if self.dist[k] >= 1.0:
                 self.dist[k] -= 1.0
                 laps.append((now - self.dist[k] / v, k))
+                self.dist[k] -= random.gauss(0, 0.005)  # the next lap's length varies a little
         return sorted(laps)
 
 
@@ -166,7 +171,8 @@ class C7042(Device):
         r = bytearray(15)
         r[0] = self.power | sum(1 << k for k in self.hand if 1 <= k <= 6)
         for k in range(1, 7):
-            r[k] = (self.hand[k][0] & 0xFF if k in self.hand else 0) ^ 0xFF
+            h = self.hand.get(k, [0]) + [0, 0]
+            r[k] = (h[0] & 0xFF | bool(h[1]) << 7 | bool(h[2]) << 6) ^ 0xFF
         r[7] = min(255, 10 + sum(self.drive)) if self.power else 0
         if self.queue:
             t, k = self.queue.pop(0)
@@ -315,7 +321,6 @@ class Pit(Device):
         super().__init__(name, link)
         self.c7030, self.hits, self.next, self.due, self.t0 = c7030, [], 0, None, time.monotonic()
         self.lights, self.main = {k: '...' for k in range(1, 7)}, 'red off, green off'
-        self.auto = time.monotonic() + 10 if AUTO else None
 
     def feed(self):
         for b in self.buf:
@@ -331,9 +336,6 @@ class Pit(Device):
         if self.due and now >= self.due:
             self.due = None
             self.say('lights: ' + ' '.join('%d[%s]' % kv for kv in self.lights.items()) + '; main ' + self.main)
-        if self.auto and now >= self.auto:
-            self.auto = now + 10
-            self.command(['pit', '1'])
         if not self.c7030:
             for k in self.hits:
                 self.port.write(bytes([k]))
