@@ -343,7 +343,7 @@ Partial Public Class frmRaceManager
                 For Person = 0 To ResultGrid.Rows.Count - 1
                     If ResultGrid.Rows(Person).Cells(0).Value Then
                         n += 1
-                        TotalTimeCmd.CommandText = "SELECT LapEnd FROM Lap WHERE EntryID=@EntryID AND LapNumber=@LapNumber"
+                        TotalTimeCmd.CommandText = "SELECT LapTime FROM Lap WHERE EntryID=@EntryID AND LapNumber=@LapNumber"
                         ' The command is reused for every query, and without clearing, each pass
                         ' would add another copy of both parameters.
                         TotalTimeCmd.Parameters.Clear()
@@ -356,7 +356,8 @@ Partial Public Class frmRaceManager
                         Total = TotalTimeCmd.ExecuteScalar
 
                         ' On the text Y axis, n (1, 2, 3...) places the bar at the nth ticked
-                        ' entry, and Total sets the segment length along X.
+                        ' entry, and Total, the lap's own time, sets the segment length along X,
+                        ' so the stacked bar ends at the entry's race time.
                         PointList.Add(Total, n)
                     End If
 
@@ -564,7 +565,8 @@ Partial Public Class frmRaceManager
     End Sub
 
     ''' <summary>
-    ''' One bar per ticked entry with the penalties of all its laps, named like the other graphs.
+    ''' One bar per ticked entry with the penalties it ended with (a lap holds the count standing at
+    ''' its end), named like the other graphs.
     ''' </summary>
     Private Sub DrawPenaltiesGraph()
         Dim Bar As BarItem
@@ -577,7 +579,7 @@ Partial Public Class frmRaceManager
             .GraphPane.GraphObjList.Clear()
 
             PenaltyCmd = MyDB.Connection.CreateCommand
-            PenaltyCmd.CommandText = "SELECT TOTAL(Penalties) FROM Lap WHERE EntryID=@EntryID"
+            PenaltyCmd.CommandText = "SELECT TOTAL(Penalties) FROM Lap WHERE EntryID=@EntryID AND LapNumber=(SELECT MAX(LapNumber) FROM Lap WHERE EntryID=@EntryID)"
             For Person As Integer = 0 To ResultGrid.Rows.Count - 1
                 If ResultGrid.Rows(Person).Cells(0).Value Then
                     n += 1

@@ -55,18 +55,22 @@ Public Class RaceManagerTests
         End Try
     End Sub
 
-    ' A run race with saved laps for two entries draws one lap-time curve per entry.
+    ' A run race with saved laps for two entries draws one lap-time curve per entry, Race Times
+    ' bars that end at each entry's race time and Penalties bars with the count each ended with.
     <Fact>
-    Public Sub LapGraphHasACurvePerEntry()
+    Public Sub GraphsShowEachEntrysLaps()
         OpenDB(People.Concat(OneRace).Concat({"INSERT INTO ENTRY(RACEID,CONTROLLERID,DRIVERID,CARID,FINISHPOSITION) VALUES(1,1,1,1,1),(1,2,2,2,2)",
             "INSERT INTO LAP(ENTRYID,LAPNUMBER,LAPTIME,LAPFUEL,LAPEND,FUELEND,PITTIME,TRACKCALLTIME,PENALTIES) VALUES" &
-            "(1,1,5.1,1,5.1,99,0,0,0),(1,2,5,1,10.1,98,0,0,0),(1,3,4.9,1,15,97,0,0,0),(2,1,5.5,1,5.5,99,0,0,0),(2,2,5.4,1,10.9,98,0,0,0)"}).ToArray)
+            "(1,1,5.1,1,5.1,99,0,0,1),(1,2,5,1,10.1,98,0,0,2),(1,3,4.9,1,15,97,0,0,1),(2,1,5.5,1,5.5,99,0,0,0),(2,2,5.4,1,10.9,98,0,0,0)"}).ToArray)
         Dim rm As New frmRaceManager
         Try
             rm.RefreshTree()
             rm.RaceTree.SelectedNode = rm.RaceTree.Root.FindChildNodeByTag(Of RaceTreeNode)("R1")
             Dim curves = rm.Graph1.GraphPane.CurveList.OfType(Of ZedGraph.LineItem).ToList
             Assert.Equal({3, 2}, curves.Select(Function(c) c.Points.Count))
+            Dim points = Function(g As ZedGraph.ZedGraphControl) g.GraphPane.CurveList.SelectMany(Function(c) Enumerable.Range(0, c.Points.Count).Select(Function(i) c.Points(i)))
+            Assert.Equal({15.0, 10.9}, points(rm.Graph3).GroupBy(Function(p) p.Y).Select(Function(g) Math.Round(g.Sum(Function(p) p.X), 3)))
+            Assert.Equal({1.0, 0.0}, points(rm.Graph6).Select(Function(p) p.Y))
         Finally
             CloseDB(rm)
         End Try
