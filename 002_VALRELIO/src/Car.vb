@@ -512,7 +512,8 @@ Public Class Car
             Return pStartPosition
         End Get
         Set(ByVal Value As Integer)
-            ' Called by CarsGrid and Car.Reset
+            ' Set from the lane's Grid box when the race manager starts a race; Reset keeps it, as it
+            ' keeps the start fuel and delay.
             pStartPosition = Value
         End Set
     End Property
@@ -1696,7 +1697,6 @@ Public Class Car
         Instruments.PenaltyLeds.Value = 0
         UpdateFuelLights(True)
 
-        StartPosition = 0
         SetThrottleMap(MyPB, Me)        ' only class car speed
 
     End Sub

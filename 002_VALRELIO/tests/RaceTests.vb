@@ -14,7 +14,8 @@ Public Class RaceTests
         End Try
     End Sub
 
-    ' A Grand Prix of 2 laps started from the race manager ends, and its results are saved and shown.
+    ' A Grand Prix of 2 laps started from the race manager ends, and its results are saved with the
+    ' lanes' grid positions and shown.
     <Fact>
     Public Sub GrandPrixOfTwoLapsEndsAndIsSaved()
         Dim file As String = Path.Combine(Path.GetTempPath(), "race-" & Guid.NewGuid.ToString & ".db3")
@@ -23,7 +24,7 @@ Public Class RaceTests
         cmd.CommandText = "INSERT INTO Series (SeriesID, Name) VALUES (1, 'S'); INSERT INTO Event VALUES (1, 1, 'E');" &
             "INSERT INTO Race (RaceID, EventID, Name, Mode, Duration) VALUES (1, 1, 'GP', 1, 2);" &
             "INSERT INTO Car (CarID, Name) VALUES (1, 'C1'), (2, 'C2'); INSERT INTO Driver (DriverID, Name) VALUES (1, 'Ann'), (2, 'Bob');" &
-            "INSERT INTO Entry (RaceID, ControllerID, DriverID, CarID, StartFuel, StartDelay) VALUES (1, 1, 1, 1, 100, 0), (1, 3, 2, 2, 100, 0)"
+            "INSERT INTO Entry (RaceID, ControllerID, DriverID, CarID, StartFuel, StartDelay, StartPosition) VALUES (1, 1, 1, 1, 100, 0, 3), (1, 3, 2, 2, 100, 0, 1)"
         cmd.ExecuteNonQuery()
         db.Close()
         db.Pacers.KillWorker()
@@ -43,8 +44,8 @@ Public Class RaceTests
             WaitFor(Function() MyRace.Status = Race.StatusValues.Ended, 8)
             Assert.Equal(Race.StatusValues.Ended, MyRace.Status)
             cmd = MyDB.Connection.CreateCommand
-            cmd.CommandText = "SELECT (SELECT HasRun FROM Race WHERE RaceID = 1) || ' ' || (SELECT group_concat(ControllerID || ':' || FinishPosition) FROM Entry) || ' ' || (SELECT COUNT(*) FROM Lap)"
-            Assert.Equal("1 1:1,3:2 4", cmd.ExecuteScalar())
+            cmd.CommandText = "SELECT (SELECT HasRun FROM Race WHERE RaceID = 1) || ' ' || (SELECT group_concat(ControllerID || ':' || StartPosition || ':' || FinishPosition) FROM Entry) || ' ' || (SELECT COUNT(*) FROM Lap)"
+            Assert.Equal("1 1:3:1,3:1:2 4", cmd.ExecuteScalar())
             Assert.Equal(2, frmRaceManager.ResultGrid.Rows.Count)
         Finally
             MyDB.Close()
