@@ -10,8 +10,9 @@ Public Class Lights
             Return MyBase.Visible
         End Get
         Set(value As Boolean)
-            ' Returning early when the value is unchanged avoids reordering the control.
-            If value = MyBase.Visible Then Exit Property
+            ' Returning early when already shown avoids reordering the control. A hide always goes
+            ' through: Visible reads False while the form is behind another tab.
+            If value AndAlso MyBase.Visible Then Exit Property
             MyBase.Visible = value
             If (value = True) Then
                 Me.BringToFront()

@@ -53,6 +53,26 @@ Public Class RaceTests
         End Try
     End Sub
 
+    ' The lights, shown at the green while the leaderboard is behind another tab, are hidden 3 s
+    ' later all the same, so the leaderboard brought forward shows the positions.
+    <Fact>
+    Public Sub LightsBehindATabAreHiddenAfterTheStart()
+        Open()
+        Dim board As frmLeaderboard = Global.VALRELIO.My.MyProject.Forms.frmLeaderboard
+        Try
+            MyRace.Type = Race.TypeValues.GrandPrix
+            MyRace.Duration = 10
+            MyRace.Status = Race.StatusValues.Starting
+            MyRace.Status = Race.StatusValues.Running
+            WaitFor(Function() False, 4)
+            board.Visible = True
+            Assert.False(board.Lights.Visible)
+        Finally
+            board.Visible = False
+            Close()
+        End Try
+    End Sub
+
     ' A timed race stops running when the timer window's clock has counted down to zero.
     <Fact>
     Public Sub TimedRaceEndsWhenTheClockRunsOut()
