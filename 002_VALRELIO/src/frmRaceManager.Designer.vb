@@ -753,7 +753,6 @@ Partial Class frmRaceManager
         Me.Title4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         'Fuel1
         Me.Fuel1.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Fuel1.AutoSize = True
         Me.Fuel1.Location = New System.Drawing.Point(311, 15)
         Me.Fuel1.Name = "Fuel1"
         Me.Fuel1.Size = New System.Drawing.Size(72, 20)
@@ -761,7 +760,6 @@ Partial Class frmRaceManager
         Me.Fuel1.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         'Fuel2
         Me.Fuel2.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Fuel2.AutoSize = True
         Me.Fuel2.Location = New System.Drawing.Point(311, 34)
         Me.Fuel2.Name = "Fuel2"
         Me.Fuel2.Size = New System.Drawing.Size(72, 20)
@@ -769,7 +767,6 @@ Partial Class frmRaceManager
         Me.Fuel2.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         'Fuel3
         Me.Fuel3.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Fuel3.AutoSize = True
         Me.Fuel3.Location = New System.Drawing.Point(311, 53)
         Me.Fuel3.Name = "Fuel3"
         Me.Fuel3.Size = New System.Drawing.Size(72, 20)
@@ -777,7 +774,6 @@ Partial Class frmRaceManager
         Me.Fuel3.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         'Fuel4
         Me.Fuel4.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Fuel4.AutoSize = True
         Me.Fuel4.Location = New System.Drawing.Point(311, 72)
         Me.Fuel4.Name = "Fuel4"
         Me.Fuel4.Size = New System.Drawing.Size(72, 20)
@@ -785,7 +781,6 @@ Partial Class frmRaceManager
         Me.Fuel4.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         'Fuel5
         Me.Fuel5.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Fuel5.AutoSize = True
         Me.Fuel5.Location = New System.Drawing.Point(311, 91)
         Me.Fuel5.Name = "Fuel5"
         Me.Fuel5.Size = New System.Drawing.Size(72, 20)
@@ -793,7 +788,6 @@ Partial Class frmRaceManager
         Me.Fuel5.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
         'Fuel6
         Me.Fuel6.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Fuel6.AutoSize = True
         Me.Fuel6.Location = New System.Drawing.Point(311, 110)
         Me.Fuel6.Name = "Fuel6"
         Me.Fuel6.Size = New System.Drawing.Size(72, 20)

@@ -76,6 +76,21 @@ Public Class RaceManagerTests
         End Try
     End Sub
 
+    ' Shown, each lane's Fuel box is laid out as tall as the Delay box beside it, so it can be read
+    ' and set.
+    <Fact>
+    Public Sub FuelBoxesShowLikeTheDelayBoxes()
+        OpenDB(People.Concat(OneRace).ToArray)
+        Dim rm As New frmRaceManager
+        Try
+            rm.Show()
+            Dim height = Function(col As Integer) Enumerable.Range(1, 6).Select(Function(r) rm.TableLayoutPanel.GetControlFromPosition(col, r).Height)
+            Assert.Equal(height(5), height(4))
+        Finally
+            CloseDB(rm)
+        End Try
+    End Sub
+
     ' The program's objects and MyDB: a new database file with the given rows.
     Friend Shared Sub OpenDB(sql() As String)
         Globals.CreateObjects()
