@@ -14,7 +14,8 @@ Public Class RaceTests
         End Try
     End Sub
 
-    ' A Grand Prix of 2 laps started from the race manager ends, and its results are saved and shown.
+    ' A Grand Prix of 2 laps started from the race manager ends, and its results are saved with the
+    ' lanes' grid positions and shown.
     <Fact>
     Public Sub GrandPrixOfTwoLapsEndsAndIsSaved()
         Dim file As String = Path.Combine(Path.GetTempPath(), "race-" & Guid.NewGuid.ToString & ".db3")
@@ -23,7 +24,7 @@ Public Class RaceTests
         cmd.CommandText = "INSERT INTO Series (SeriesID, Name) VALUES (1, 'S'); INSERT INTO Event VALUES (1, 1, 'E');" &
             "INSERT INTO Race (RaceID, EventID, Name, Mode, Duration) VALUES (1, 1, 'GP', 1, 2);" &
             "INSERT INTO Car (CarID, Name) VALUES (1, 'C1'), (2, 'C2'); INSERT INTO Driver (DriverID, Name) VALUES (1, 'Ann'), (2, 'Bob');" &
-            "INSERT INTO Entry (RaceID, ControllerID, DriverID, CarID, StartFuel, StartDelay) VALUES (1, 1, 1, 1, 100, 0), (1, 3, 2, 2, 100, 0)"
+            "INSERT INTO Entry (RaceID, ControllerID, DriverID, CarID, StartFuel, StartDelay, StartPosition) VALUES (1, 1, 1, 1, 100, 0, 3), (1, 3, 2, 2, 100, 0, 1)"
         cmd.ExecuteNonQuery()
         db.Close()
         db.Pacers.KillWorker()
@@ -43,11 +44,31 @@ Public Class RaceTests
             WaitFor(Function() MyRace.Status = Race.StatusValues.Ended, 8)
             Assert.Equal(Race.StatusValues.Ended, MyRace.Status)
             cmd = MyDB.Connection.CreateCommand
-            cmd.CommandText = "SELECT (SELECT HasRun FROM Race WHERE RaceID = 1) || ' ' || (SELECT group_concat(ControllerID || ':' || FinishPosition) FROM Entry) || ' ' || (SELECT COUNT(*) FROM Lap)"
-            Assert.Equal("1 1:1,3:2 4", cmd.ExecuteScalar())
+            cmd.CommandText = "SELECT (SELECT HasRun FROM Race WHERE RaceID = 1) || ' ' || (SELECT group_concat(ControllerID || ':' || StartPosition || ':' || FinishPosition) FROM Entry) || ' ' || (SELECT COUNT(*) FROM Lap)"
+            Assert.Equal("1 1:3:1,3:1:2 4", cmd.ExecuteScalar())
             Assert.Equal(2, frmRaceManager.ResultGrid.Rows.Count)
         Finally
             MyDB.Close()
+            Close()
+        End Try
+    End Sub
+
+    ' The lights, shown at the green while the leaderboard is behind another tab, are hidden 3 s
+    ' later all the same, so the leaderboard brought forward shows the positions.
+    <Fact>
+    Public Sub LightsBehindATabAreHiddenAfterTheStart()
+        Open()
+        Dim board As frmLeaderboard = Global.VALRELIO.My.MyProject.Forms.frmLeaderboard
+        Try
+            MyRace.Type = Race.TypeValues.GrandPrix
+            MyRace.Duration = 10
+            MyRace.Status = Race.StatusValues.Starting
+            MyRace.Status = Race.StatusValues.Running
+            WaitFor(Function() False, 4)
+            board.Visible = True
+            Assert.False(board.Lights.Visible)
+        Finally
+            board.Visible = False
             Close()
         End Try
     End Sub
