@@ -1119,11 +1119,12 @@ Public Class Car
         If pLapCount = 999 Then
             Instruments.LapCount.Digits = 4
         End If
+        ' Stored times are relative to Race.PBStartTime. Every per-lap list gains one entry here
+        ' so the indexes stay aligned. LapEnd gains it before the count rises, since pace
+        ' recording reads LapEnd(LapCount) on the throttle worker thread.
+        pLapEnd.Add(laptime - Race.PBStartTime)
         pLapCount = pLapCount + 1 'Add 1 to number of laps counted so far
         frmSyslog.AddText(ID, "Adding lap, time = " & laptime & ", count = " & pLapCount)
-        ' Stored times are relative to Race.PBStartTime. Every per-lap list gains one entry here
-        ' so the indexes stay aligned.
-        pLapEnd.Add(laptime - Race.PBStartTime)
         pFuelEnd.Add(FuelTankPercentage)
         ' Records the penalty count as it stands at the end of this lap.
         pPenalties.Add(PenaltyCount)    ' Adds same as last lap

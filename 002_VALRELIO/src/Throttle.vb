@@ -137,10 +137,11 @@ Public Class Throttle
             ' pIntervalFilter holds eight times a running average of the gap between updates, and
             ' each update replaces one eighth of it with the new gap. With steady 20 ms updates it
             ' settles at 160, and 160 >> 3 gives 20 ms, so UpdateFrequency reads 50 per second.
+            ' A backlog handed over in one burst comes within the same millisecond: 1 ms at least.
             i = Now.Subtract(pLastChange).TotalMilliseconds
             pIntervalFilter -= pIntervalFilter >> 3
             pIntervalFilter += i
-            pUpdateFrequency = 1000 / (pIntervalFilter >> 3)
+            pUpdateFrequency = 1000 / Math.Max(pIntervalFilter >> 3, 1)
             pLastChange = Now
 
             ' Keeps only bits 0 to 5, so the raw throttle is 0 to 63.

@@ -93,6 +93,47 @@ Public Class RaceTests
         End Try
     End Sub
 
+    ' Readings handed over in one burst, as the throttle worker does after a stall, come within the
+    ' same millisecond; steady 20 ms readings after them still read about 50 per second.
+    <Fact>
+    Public Sub ThrottleBurstThenSteadyReadingsReadFiftyPerSecond()
+        Open()
+        Try
+            Dim t As Throttle = MyCars(1).Throttle
+            For i As Integer = 1 To 200
+                t.Value = 30
+            Next
+            For i As Integer = 1 To 60
+                Threading.Thread.Sleep(20)
+                t.Value = 30
+            Next
+            Assert.InRange(t.UpdateFrequency, 40, 55)
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' Pace recording reads LapEnd(LapCount) on the throttle worker at any moment: read while AddLap
+    ' writes its log line, it finds the end of the lap just counted.
+    <Fact>
+    Public Sub LapEndIsThereOnceTheLapIsCounted()
+        Open()
+        Dim log As frmSyslog = Global.VALRELIO.My.MyProject.Forms.frmSyslog
+        Try
+            GetType(Application).GetMethod("AddForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {log})
+            log.FilterListBox.Items.Add("All", True)
+            Dim c As Car = MyCars(1)
+            Dim ends As New List(Of Decimal)
+            AddHandler log.DebugText.TextChanged, Sub() ends.Add(c.LapEnd(c.LapCount))
+            MyRace.Status = Race.StatusValues.FreePractice
+            c.AddLap(5D)
+            Assert.Equal({5D - MyRace.PBStartTime}, ends)
+        Finally
+            log.Dispose()
+            Close()
+        End Try
+    End Sub
+
     ' The program's objects on a C7042 powerbase, and frmMain, to which track events are marshalled:
     ' Mono lists a form in OpenForms only once it is shown, so it is listed here without its Load.
     ' Mono runs a timer only if its thread had a window when it started, so frmMain's handle comes
