@@ -1645,7 +1645,12 @@ Public Class Car
     Public Sub [Reset]()
         ' To reset readings to suit a new race
 
-        pLapCount = -1
+        ' Pace recording reads LapCount and then LapEnd(LapCount) on the throttle worker thread
+        ' (PaceThrottle.PBRecordThrottle), under the same lock, so it never sees one reset without the other.
+        SyncLock Me
+            pLapCount = -1
+            pLapEnd.Clear()
+        End SyncLock
         Instruments.LapCount.Digits = 3
         pPitCount = 0
         pFinished = False
@@ -1666,7 +1671,6 @@ Public Class Car
         ' start-line crossing. pPitTime and pTrackCallTime hold LapCount + 2, so the lap in
         ' progress always has a slot. pLapFuel runs one further ahead so BurnFuel can write before
         ' the first crossing.
-        pLapEnd.Clear()
         pLapFuel.Clear()
         pLapFuel.Add(0)
         pLapFuel.Add(0)

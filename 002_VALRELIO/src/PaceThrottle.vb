@@ -61,31 +61,33 @@ Public Class PaceThrottle
     Public Sub PBRecordThrottle(c As Car, throttle As Byte, clockTime As Decimal)
 
         ' Samples are dropped unless the car has a car ID, has started counting laps and the race
-        ' has a track.
-        If pRecordData And c.CarID > 0 And c.LapCount > -1 And c.Race.TrackID > 0 Then
+        ' has a track. Car.Reset clears the lap count and lap ends under the same lock.
+        SyncLock c
+            If pRecordData And c.CarID > 0 And c.LapCount > -1 And c.Race.TrackID > 0 Then
 
-            ' The offset is measured from the end of the car's previous lap, so every recorded lap
-            ' starts near zero.
-            Dim RawData As Decimal = clockTime - c.LapEnd(c.LapCount)
-            Dim tmpData As New RecordedData
+                ' The offset is measured from the end of the car's previous lap, so every recorded lap
+                ' starts near zero.
+                Dim RawData As Decimal = clockTime - c.LapEnd(c.LapCount)
+                Dim tmpData As New RecordedData
 
-            tmpData.TrackID = c.Race.TrackID
-            tmpData.CarID = c.CarID
-            tmpData.RaceStart = c.Race.StartTime
-            tmpData.ID = c.ID
-            tmpData.LapID = c.LapCount
-            tmpData.TimeOffset = RawData
-            ' Bits 6 and 7 carry the lane-change and brake flags, so they are masked off here,
-            ' leaving a throttle value of 0 to 63.
-            tmpData.Throttle = throttle And Not (&H40) And Not (&H80)
-            tmpData.LaneChange = BitHandling.IsBitSet(throttle, 6)
-            tmpData.Brake = BitHandling.IsBitSet(throttle, 7)
-            tmpData.LapFlag = False
-            tmpData.ExitFlag = False
+                tmpData.TrackID = c.Race.TrackID
+                tmpData.CarID = c.CarID
+                tmpData.RaceStart = c.Race.StartTime
+                tmpData.ID = c.ID
+                tmpData.LapID = c.LapCount
+                tmpData.TimeOffset = RawData
+                ' Bits 6 and 7 carry the lane-change and brake flags, so they are masked off here,
+                ' leaving a throttle value of 0 to 63.
+                tmpData.Throttle = throttle And Not (&H40) And Not (&H80)
+                tmpData.LaneChange = BitHandling.IsBitSet(throttle, 6)
+                tmpData.Brake = BitHandling.IsBitSet(throttle, 7)
+                tmpData.LapFlag = False
+                tmpData.ExitFlag = False
 
-            RecordedDataQueue.Produce(tmpData)
+                RecordedDataQueue.Produce(tmpData)
 
-        End If
+            End If
+        End SyncLock
 
     End Sub
 
