@@ -1094,7 +1094,7 @@ Public Class Car
         Dim laptemp, tempmax As Decimal
         Dim initialposition As Integer
 
-        If LapCount > 0 AndAlso laptime - LapEnd(LapCount) < Race.MinLapTime Then
+        If LapCount > 0 AndAlso laptime - Race.PBStartTime - LapEnd(LapCount) < Race.MinLapTime Then
             ' Discard lap, only if not lap 1
             Return False
         End If

@@ -67,7 +67,7 @@ Public Class PaceThrottle
 
                 ' The offset is measured from the end of the car's previous lap, so every recorded lap
                 ' starts near zero.
-                Dim RawData As Decimal = clockTime - c.LapEnd(c.LapCount)
+                Dim RawData As Decimal = clockTime - c.Race.PBStartTime - c.LapEnd(c.LapCount)
                 Dim tmpData As New RecordedData
 
                 tmpData.TrackID = c.Race.TrackID

@@ -155,6 +155,61 @@ Public Class RaceTests
         End Try
     End Sub
 
+    ' On a C7042 lap ends count from the start reading: with a 3 s minimum lap, a crossing 1 s after
+    ' the last is not counted, and one 5 s after it is.
+    <Fact>
+    Public Sub MinimumLapTimeCountsFromTheLastLapOnAC7042()
+        Open()
+        Try
+            Dim c As Car = MyCars(1)
+            StartAt(7D)
+            MyRace.MinLapTime = 3
+            c.AddLap(8D)
+            c.AddLap(13D)
+            Assert.False(c.AddLap(14D))
+            Assert.True(c.AddLap(18D))
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' A throttle reading just after a lap's end, recorded for the pace car on a C7042, is kept at an
+    ' offset near zero into the lap.
+    <Fact>
+    Public Sub RecordedPaceLapStartsNearZeroOnAC7042()
+        Open()
+        Try
+            Dim c As Car = MyCars(1)
+            StartAt(7D)
+            MyRace.TrackID = 1
+            c.CarID = 1
+            c.Throttle.Connected = True
+            MyPacers.RecordData = True
+            c.AddLap(8D)
+            MyPacers.PBRecordLap(c)
+            SetClock(8.05D)
+            c.Throttle.Value = 30
+            MyPacers.PBRecordLap(c)
+            WaitFor(Function() MyPacers.PaceData.Rows.Count > 0, 3)
+            Assert.InRange(CDec(MyPacers.PaceData.Rows(0)("TimeOffset")), 0D, 0.1D)
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' Starts a Grand Prix with the powerbase clock reading start.
+    Private Sub StartAt(start As Decimal)
+        MyRace.Type = Race.TypeValues.GrandPrix
+        MyRace.Duration = 10
+        MyRace.Status = Race.StatusValues.Starting
+        SetClock(start)
+        MyRace.Status = Race.StatusValues.Running
+    End Sub
+
+    Private Sub SetClock(t As Decimal)
+        GetType(Powerbase).GetField("pClockTime", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(MyPB, t)
+    End Sub
+
     ' The program's objects on a C7042 powerbase, and frmMain, to which track events are marshalled:
     ' Mono lists a form in OpenForms only once it is shown, so it is listed here without its Load.
     ' Mono runs a timer only if its thread had a window when it started, so frmMain's handle comes
