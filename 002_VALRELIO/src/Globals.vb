@@ -296,6 +296,19 @@ Module Globals
     End Function
 
     ''' <summary>
+    ''' Mono's list box, bound to a sorted source, neither follows a re-sort nor repaints an edited
+    ''' name by itself: after a move the refresh gives it the view's order and the moved row, still
+    ''' current, is selected again.
+    ''' </summary>
+    Public Sub FollowListMove(ByVal source As BindingSource, ByVal list As ListBox, ByVal e As System.ComponentModel.ListChangedEventArgs)
+        If e.ListChangedType = System.ComponentModel.ListChangedType.ItemMoved Then
+            source.CurrencyManager.Refresh()
+            list.SelectedIndex = source.Position
+        End If
+        list.Invalidate()
+    End Sub
+
+    ''' <summary>
     ''' This is the reverse of GetColour: LawnGreen maps to Green and DeepSkyBlue to Blue. Any other
     ''' name, including hex names of ARGB colours, gives Red.
     ''' </summary>

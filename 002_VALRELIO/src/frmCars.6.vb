@@ -255,14 +255,7 @@ Partial Public Class frmCars
     Private Sub CarSource_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs) Handles CarSource.ListChanged
         'update the screen based on which record is current
         If CarSource.Count > 0 Then CarSource.Position = e.NewIndex
-        ' Mono's list box neither follows a re-sort nor repaints an edited name by itself: after a
-        ' move the refresh gives it the view's order and the moved car, still current, is selected
-        ' again.
-        If e.ListChangedType = System.ComponentModel.ListChangedType.ItemMoved Then
-            CarSource.CurrencyManager.Refresh()
-            CarList.SelectedIndex = CarSource.Position
-        End If
-        CarList.Invalidate()
+        FollowListMove(CarSource, CarList, e)
     End Sub
 
     Private Sub UpdateCarSettings()

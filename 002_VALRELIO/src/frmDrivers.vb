@@ -291,13 +291,7 @@ Public Class frmDrivers
 
     Private Sub DriverSource_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs) Handles DriverSource.ListChanged
         If DriverSource.Count > 0 Then DriverSource.Position = e.NewIndex
-        ' As in frmCars: under Mono the list takes the view's order again after a move, with the
-        ' moved driver selected, and repaints edited names.
-        If e.ListChangedType = System.ComponentModel.ListChangedType.ItemMoved Then
-            DriverSource.CurrencyManager.Refresh()
-            DriverList.SelectedIndex = DriverSource.Position
-        End If
-        DriverList.Invalidate()
+        FollowListMove(DriverSource, DriverList, e)
     End Sub
 
     Private Sub UpdateDriverSettings()

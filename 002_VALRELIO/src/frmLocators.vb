@@ -330,17 +330,12 @@ Public Class frmLocators
     End Sub
     ''' <summary>
     ''' With Sort = "NAME", renaming a row can move it in the list. Following e.NewIndex keeps the
-    ''' added or edited row selected. As in frmCars, under Mono the list takes the view's order again
-    ''' after a move, with the moved locator selected, and repaints edited names.
+    ''' added or edited row selected; FollowListMove keeps the list box showing it under Mono.
     ''' </summary>
     Private Sub LocatorSource_ListChanged(sender As Object, e As System.ComponentModel.ListChangedEventArgs) Handles LocatorSource.ListChanged
 
         If LocatorSource.Count > 0 Then LocatorSource.Position = e.NewIndex
-        If e.ListChangedType = System.ComponentModel.ListChangedType.ItemMoved Then
-            LocatorSource.CurrencyManager.Refresh()
-            LocatorList.SelectedIndex = LocatorSource.Position
-        End If
-        LocatorList.Invalidate()
+        FollowListMove(LocatorSource, LocatorList, e)
 
     End Sub
     Private Sub UpdateLocatorSettings()

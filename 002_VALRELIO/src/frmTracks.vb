@@ -476,15 +476,10 @@ Public Class frmTracks
 
     Private Sub TrackSource_ListChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ListChangedEventArgs) Handles TrackSource.ListChanged
         ' Keeps the current row on whatever row just changed. After AddNew the new row becomes
-        ' current, and after a rename re-sorts the list the renamed track stays current. As in
-        ' frmCars, under Mono the list takes the view's order again after a move, with the moved
-        ' track selected, and repaints edited names.
+        ' current, and after a rename re-sorts the list the renamed track stays current and, through
+        ' FollowListMove, selected.
         If TrackSource.Count > 0 Then TrackSource.Position = e.NewIndex
-        If e.ListChangedType = System.ComponentModel.ListChangedType.ItemMoved Then
-            TrackSource.CurrencyManager.Refresh()
-            TrackList.SelectedIndex = TrackSource.Position
-        End If
-        TrackList.Invalidate()
+        FollowListMove(TrackSource, TrackList, e)
     End Sub
 
 
