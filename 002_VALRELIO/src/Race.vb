@@ -116,6 +116,11 @@ Public Class Race
             ' after every change.
             Select Case pStatus
                 Case StatusValues.FreePractice
+                    ' Here and in Starting, cars are reset before the clock, so pace recording never pairs
+                    ' the new clock with the last session's lap ends.
+                    For Each c In Cars
+                        c.Reset()
+                    Next
                     PB.ResetTimer()
                     RaiseEvent RaceInitialising()
                     pStartTime = Now
@@ -123,14 +128,14 @@ Public Class Race
                     RaceLights.GreenOn()
                     RaceLights.Visible = False
 
-                    For Each c In Cars
-                        c.Reset()
-                    Next
                     pCarsActive.Clear()
                     pCarsOrder.Clear()
                     pTrackCall = False
                     If MyLapTower.IsOpen Then MyLapTower.FreePractice()
                 Case StatusValues.Starting
+                    For Each c In Cars
+                        c.Reset()
+                    Next
                     PB.ResetTimer()
                     RaiseEvent RaceInitialising()
                     ' Lights run on 750 ms ticks: five reds, then a random hold before green.
@@ -149,9 +154,6 @@ Public Class Race
                         Case Else
                             RaceTimer.Time = New TimeSpan(0, 0, 0)
                     End Select
-                    For Each c In Cars
-                        c.Reset()
-                    Next
                     pCarsActive.Clear()
                     pCarsOrder.Clear()
                     pTrackCall = False

@@ -174,24 +174,32 @@ Public Class RaceTests
     End Sub
 
     ' A throttle reading just after a lap's end, recorded for the pace car on a C7042, is kept at an
-    ' offset near zero into the lap.
+    ' offset near zero into the lap. Recording on from free practice keeps no reading taken once the
+    ' clock is reset for the start, which RaceInitialising follows, against the practice lap's end.
     <Fact>
     Public Sub RecordedPaceLapStartsNearZeroOnAC7042()
         Open()
         Try
             Dim c As Car = MyCars(1)
-            StartAt(7D)
             MyRace.TrackID = 1
             c.CarID = 1
             c.Throttle.Connected = True
             MyPacers.RecordData = True
+            MyRace.Status = Race.StatusValues.FreePractice
+            c.AddLap(16.8D)
+            MyPacers.PBRecordLap(c)
+            AddHandler MyRace.RaceInitialising, Sub()
+                                                   SetClock(0.05D)
+                                                   c.Throttle.Value = 30
+                                               End Sub
+            StartAt(7D)
             c.AddLap(8D)
             MyPacers.PBRecordLap(c)
             SetClock(8.05D)
             c.Throttle.Value = 30
             MyPacers.PBRecordLap(c)
             WaitFor(Function() MyPacers.PaceData.Rows.Count > 0, 3)
-            Assert.InRange(CDec(MyPacers.PaceData.Rows(0)("TimeOffset")), 0D, 0.1D)
+            Assert.All(MyPacers.PaceData.Rows.Cast(Of DataRow), Sub(r) Assert.InRange(CDec(r("TimeOffset")), 0D, 0.1D))
         Finally
             Close()
         End Try
