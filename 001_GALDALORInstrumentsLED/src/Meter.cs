@@ -610,6 +610,7 @@ namespace GALDALOR.Instruments.LED
 		private void led1_Change(object sender, System.EventArgs e)
 		{
             UpdateMeter();
+            FireChange(e);
 		}
 
 		private void led1_Click(object sender, System.EventArgs e)

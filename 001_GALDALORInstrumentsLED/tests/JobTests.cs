@@ -28,6 +28,10 @@ public class JobTests
         meter.Value = 13;
         Assert.Equal(1, warnings);
         Assert.Equal(0, others);
+        int changes = 0;
+        meter.Change += (s, e) => changes++;
+        Invoke(meter.Controls[0], typeof(Control), "OnMouseUp", new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0));
+        Assert.Equal(1, changes);
     }
 
     [Fact]
