@@ -1,5 +1,5 @@
 /* Stand-in for XtrFun.dll, written from this program's calls (XtrFun.vb, Throttle.vb, PBPro.vb,
-   frmCars.6.vb): xtf_Spline evaluates a natural cubic spline through n points at x.
+   frmCars.CarOptions.vb): xtf_Spline evaluates a natural cubic spline through n points at x.
    Returns 0 on success, 1 when n < 2 or the xs do not strictly rise. Outside the knots the
    curve continues as the straight line of its end slope. */
 #include <stdlib.h>
