@@ -2,7 +2,7 @@
 # Starts the program under Mono (inside Xvfb when there is no display). Build it first: dotnet build VALRELIO.sln
 set -u
 here="$(cd "$(dirname "$0")" && pwd)"
-bin="$here/002_VALRELIO/src/bin/Debug/net48"
+bin="$here/VALRELIO/src/bin/Debug/net48"
 # Windows always has the per-user application-data folder that the licence dialog writes to.
 mkdir -p "$HOME/.local/share"
 export MONO_IOMAP=all

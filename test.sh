@@ -8,11 +8,11 @@ export MONO_IOMAP=all
 # The tests write settings to the registry, which Mono keeps under $HOME: give them a fresh one.
 export HOME="$(mktemp -d)"
 # Lets Mono's SerialPort open the simulators' pseudo-terminals (stubs/native/ptyshim.c).
-export LD_PRELOAD="$PWD/002_VALRELIO/tests/bin/Debug/net48/libptyshim.so"
+export LD_PRELOAD="$PWD/VALRELIO/tests/bin/Debug/net48/libptyshim.so"
 xvfb=(); [ -n "${DISPLAY:-}" ] || xvfb=(xvfb-run -a -s "-screen 0 1280x1024x24")
 "${xvfb[@]}" mono "$runner" \
-  001_GALDALORInstrumentsLED/tests/bin/Debug/net48/GALDALOR.Instruments.Tests.dll \
-  002_VALRELIO/tests/bin/Debug/net48/VALRELIO.Tests.dll -noshadow -parallel none | tee /tmp/valrelio-tests.log
+  GALDALOR.Instruments/tests/bin/Debug/net48/GALDALOR.Instruments.Tests.dll \
+  VALRELIO/tests/bin/Debug/net48/VALRELIO.Tests.dll -noshadow -parallel none | tee /tmp/valrelio-tests.log
 rc=${PIPESTATUS[0]}
 awk '/Total: [0-9]+/ { gsub(",", ""); for (i = 1; i <= NF; i++) { if ($i == "Total:") t += $(i+1); if ($i == "Errors:") e += $(i+1); if ($i == "Failed:") f += $(i+1) } }
      END { printf "%d passed, %d failed\n", t - f - e, f + e }' /tmp/valrelio-tests.log
