@@ -343,8 +343,6 @@ Public Class Car
             '   - BurnFuel (when throttle = 0 and is leaving pit so process after 500mS delay)
             '   - Reset()         
 
-            Dim POnTrue As Boolean
-            POnTrue = True
             If Value <> Pitlane Then ' Compare incoming value with this..IsPitLane
                 If Value = False Then
                     ' Car has left pit - ignore duplicate sensors
@@ -426,7 +424,7 @@ Public Class Car
                     End If
                     Race.PitExit(Me)            ' inform all trackers
                     frmSyslog.AddText(ID, "Exit pitlane with " & PenaltyCount & " penalties")
-                ElseIf Value = POnTrue Then
+                ElseIf Value = True Then
                     PitLaneState = PitlaneStates.Inside
                     pPitEntryTime = Now
                     pPitRefuelFlag = False

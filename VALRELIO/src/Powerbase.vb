@@ -97,7 +97,7 @@ Public Class Powerbase
             ButtonState = pButtonState
         End Get
         Set(ByVal value As Byte)
-            Dim I As Integer, On1 As Boolean = True
+            Dim I As Integer
 
             ' A stored state of 0 means no reading yet since Open, so the first reading only
             ' sets the baseline and raises no events.
@@ -109,7 +109,7 @@ Public Class Powerbase
                         Select Case BitHandling.IsBitSet(value, CByte(I))
                             Case False
                                 RaiseEvent ButtonPressed(CType(I, PowerbaseButton))
-                            Case On1
+                            Case True
                                 RaiseEvent ButtonReleased(CType(I, PowerbaseButton))
                         End Select
                     End If

@@ -757,15 +757,14 @@ Public Class Throttle
             Return pConnected
         End Get
         Set(ByVal value As Boolean)
-            Dim first As Boolean = True
             If value = pConnected Then Exit Property
             pConnected = value
 
             'If we've just connected then reset the internal limits
             Select Case pConnected
-                ' first is always True, so this branch runs only on connecting. It resets pMax and
+                ' This branch runs only on connecting. It resets pMax and
                 ' the idle state, but leaves pMin unchanged.
-                Case first
+                Case True
                     pMax = 50
                     pIdleState = IdleStates.Active
             End Select
