@@ -622,21 +622,21 @@ Public Class Car
         ' Return the number of laps this car has covered during the race
         ' Used as the index into the LapTimes array
         Get
-            Dim elapsedtime As Decimal
+            Dim averageLap As Decimal
             If Race.Type = Race.TypeValues.Endurance Or Race.Type = Race.TypeValues.Pursuit Or (Race.Type = Race.TypeValues.GrandPrix And Not MySettings.LastLap) Then
-                elapsedtime = AveLapTime
+                averageLap = AveLapTime
                 Select Case PenaltyCount
                     Case 0
                         CorrectedLapCount = LapCount
                     Case 1
-                        If elapsedtime > 0 Then
-                            CorrectedLapCount = LapCount - CInt(MySettings.Penalty1EndAmt / elapsedtime)
+                        If averageLap > 0 Then
+                            CorrectedLapCount = LapCount - CInt(MySettings.Penalty1EndAmt / averageLap)
                         Else
                             CorrectedLapCount = 0
                         End If
                     Case 2
-                        If elapsedtime > 0 Then
-                            CorrectedLapCount = LapCount - CInt(MySettings.Penalty2EndAmt / elapsedtime)
+                        If averageLap > 0 Then
+                            CorrectedLapCount = LapCount - CInt(MySettings.Penalty2EndAmt / averageLap)
                         Else
                             CorrectedLapCount = 0
                         End If
@@ -644,8 +644,8 @@ Public Class Car
                         If MySettings.Penalty3Effect = RegistrySettings.Penalty3EffectTypes.Disqualified Then
                             CorrectedLapCount = LapCount
                         Else
-                            If elapsedtime > 0 Then
-                                CorrectedLapCount = LapCount - CInt(MySettings.Penalty3EndAmt / elapsedtime)
+                            If averageLap > 0 Then
+                                CorrectedLapCount = LapCount - CInt(MySettings.Penalty3EndAmt / averageLap)
                             Else
                                 CorrectedLapCount = 0
                             End If

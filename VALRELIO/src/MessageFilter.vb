@@ -23,15 +23,14 @@ Public Class MessageFilter
         Dim key As Keys = (CInt(m.WParam) And Not &H1000)
         ' Never assigned, so it stays False and every message not handled below passes through.
         Dim result As Boolean
-        ' Either Shift key counts, despite the name.
-        Dim LeftShiftPressed As Boolean = ((VALRELIO.MessageFilter.GetKeyState(CInt(Keys.LShiftKey)) < 0) Or (VALRELIO.MessageFilter.GetKeyState(CInt(Keys.RShiftKey)) < 0))
+        Dim ShiftPressed As Boolean = ((VALRELIO.MessageFilter.GetKeyState(CInt(Keys.LShiftKey)) < 0) Or (VALRELIO.MessageFilter.GetKeyState(CInt(Keys.RShiftKey)) < 0))
         ' And evaluates both sides, so MyRace.IsRunning is read for every message, not just key downs.
         If m.Msg = WM_KEYDOWN And MyRace.IsRunning Then    'is a key down and racing
             Select Case key
                 ' F1 to F6 map to Cars(1) to Cars(6). The key is swallowed even when
                 ' PenaltyMarshall is off and nothing changes.
                 Case Keys.F1
-                    If LeftShiftPressed Then 'remove penalty
+                    If ShiftPressed Then 'remove penalty
                         If MySettings.PenaltyMarshall Then
                             MyRace.Cars(1).PenaltyCount -= 1
                         End If
@@ -43,7 +42,7 @@ Public Class MessageFilter
 
                     Return True
                 Case Keys.F2
-                    If LeftShiftPressed Then 'remove penalty
+                    If ShiftPressed Then 'remove penalty
                         If MySettings.PenaltyMarshall Then
                             MyRace.Cars(2).PenaltyCount -= 1
                         End If
@@ -54,7 +53,7 @@ Public Class MessageFilter
                     End If
                     Return True
                 Case Keys.F3
-                    If LeftShiftPressed Then 'remove penalty
+                    If ShiftPressed Then 'remove penalty
                         If MySettings.PenaltyMarshall Then
                             MyRace.Cars(3).PenaltyCount -= 1
                         End If
@@ -65,7 +64,7 @@ Public Class MessageFilter
                     End If
                     Return True
                 Case Keys.F4
-                    If LeftShiftPressed Then 'remove penalty
+                    If ShiftPressed Then 'remove penalty
                         If MySettings.PenaltyMarshall Then
                             MyRace.Cars(4).PenaltyCount -= 1
                         End If
@@ -76,7 +75,7 @@ Public Class MessageFilter
                     End If
                     Return True
                 Case Keys.F5
-                    If LeftShiftPressed Then 'remove penalty
+                    If ShiftPressed Then 'remove penalty
                         If MySettings.PenaltyMarshall Then
                             MyRace.Cars(5).PenaltyCount -= 1
                         End If
@@ -87,7 +86,7 @@ Public Class MessageFilter
                     End If
                     Return True
                 Case Keys.F6
-                    If LeftShiftPressed Then 'remove penalty
+                    If ShiftPressed Then 'remove penalty
                         If MySettings.PenaltyMarshall Then
                             MyRace.Cars(6).PenaltyCount -= 1
                         End If

@@ -313,10 +313,10 @@ Module PbPro
         Dim output As Double
         Dim packet As PBWriteData
         Dim j As Integer
-        Dim zero() As Integer
+        Dim mapPoints() As Integer
         Dim pwr As Decimal
         Dim datapt(7) As Double, powerpt(7) As Double
-        zero = New Integer(16) {}
+        mapPoints = New Integer(16) {}
         If p.PBType <> Powerbase.PowerbaseType.PBPro Or Not p.IsOpen Then Return
         If Globals.MySettings.CarPerformance = True Then
             ' With FuelTankPercentage 0 the fuel term drops out and pwr equals Power / 100, as in
@@ -346,42 +346,42 @@ Module PbPro
                 Case Throttle.ThrottleProfile.Linear  'linear
                     ' At pwr 1, index 13 gives exactly 63. Indexes 14 and 15 go above 63 and are
                     ' cut back by the cap below.
-                    zero(i) = (i * pwr * 63) / 13
+                    mapPoints(i) = (i * pwr * 63) / 13
                 Case Throttle.ThrottleProfile.NonLinear  'non-linear
                     j = XtrFun.Spline(datapt(0), powerpt(0), 7, (i * 63) / 13, output)
-                    zero(i) = Math.Min(CInt(output), powerpt(6))
+                    mapPoints(i) = Math.Min(CInt(output), powerpt(6))
                 Case Else   'custom
-                    zero(i) = 0
+                    mapPoints(i) = 0
             End Select
             ' The pit lane limit takes priority. The empty-fuel and penalty rules apply only
             ' outside it, and the penalty rule applies only while fuel remains.
             If c.Pitlane Then
-                zero(i) = Math.Min(zero(i), c.SafetySpeed)
+                mapPoints(i) = Math.Min(mapPoints(i), c.SafetySpeed)
             Else
                 ' Other DisableOnEmpty values leave the curve unchanged.
                 If c.FuelTankPercentage = 0 Then
                     Select Case Globals.MySettings.DisableOnEmpty
                         Case RegistrySettings.EmptyBehaviourTypes.Disable
-                            zero(i) = 0
+                            mapPoints(i) = 0
                         Case RegistrySettings.EmptyBehaviourTypes.Slow
-                            zero(i) = Math.Min(zero(i), c.SafetySpeed)
+                            mapPoints(i) = Math.Min(mapPoints(i), c.SafetySpeed)
                     End Select
                 ElseIf c.PenaltyCount = 3 And Globals.MySettings.Penalty3Slow Then
-                    zero(i) = Math.Min(zero(i), c.SafetySpeed)
+                    mapPoints(i) = Math.Min(mapPoints(i), c.SafetySpeed)
                 End If
             End If
             ' Keeps every point at 63 or below, the same ceiling as powerpt(6). CByte below still
             ' throws OverflowException for a negative point.
-            zero(i) = Math.Min(zero(i), 63)
+            mapPoints(i) = Math.Min(mapPoints(i), 63)
         Next
         packet = New PBWriteData(19, "Throttle map")
         packet.Buffer(0) = Val("&HC" & c.ID)
         packet.Buffer(1) = &H10
         packet.Buffer(2) = &H10
         For i As Integer = 0 To 15
-            packet.Buffer(i + 3) = CByte(zero(i))
+            packet.Buffer(i + 3) = CByte(mapPoints(i))
             ' Kept per car so CheckEEPROM can compare the read-back against what was sent.
-            ThrottleMaps(c.ID, i) = zero(i)
+            ThrottleMaps(c.ID, i) = mapPoints(i)
         Next
         p.SendData(packet)
         'now check to see if the returned checksum is correct

@@ -506,7 +506,7 @@ Public Class Powerbase
 
         Dim b As Byte
         Dim i As Integer, j As Integer, wc As WorkerMessageCodes, elapsedtime As Integer
-        Dim writebufinclude(64) As Boolean, auxpkt As Boolean
+        Dim handsetConnected(64) As Boolean, auxpkt As Boolean
         Dim dt As Decimal
 
         MultiMediaTimer.timeBeginPeriod(1)
@@ -524,7 +524,7 @@ Public Class Powerbase
             For I = 0 To 5
                 ' Holds each car's last reported handset connection and starts all
                 ' disconnected.
-                writebufinclude(I) = False
+                handsetConnected(I) = False
             Next
 
             While True
@@ -675,9 +675,9 @@ Public Class Powerbase
                         ' Bits 1-6 of byte 0 report whether each car's handset is connected.
                         ' The event fires only on a change, starting from all disconnected.
                         k = BitHandling.IsBitSet(readbuf(0), CByte(i + 1))
-                        If k <> writebufinclude(i) Then
-                            writebufinclude(i) = k
-                            RaiseEvent ThrottleConnectedChanged(Throttle.ThrottleTypes.Powerbase, i + 1, writebufinclude(i))
+                        If k <> handsetConnected(i) Then
+                            handsetConnected(i) = k
+                            RaiseEvent ThrottleConnectedChanged(Throttle.ThrottleTypes.Powerbase, i + 1, handsetConnected(i))
                         End If
                     Next i
 

@@ -60,28 +60,27 @@ Public Class frmEventWizard
         Dim Car As Integer
         Dim Factor As Integer
         Dim Grid As Integer
-        Dim X, Y, DriverCount, CarCount, RowCount As Integer
+        Dim X, Y, DriverCount, TickedDriverCount, RowCount As Integer
         ' Row Factor - 1 maps position to grid column for Euro rotation; with 4 positions,
         ' {1,3,4,2} puts consecutive drivers in columns 1,3,4,2. Only the first Factor entries of
         ' a row are read.
         Dim Modifier(,) As Integer = {{1, 0, 0, 0, 0, 0}, {1, 2, 0, 0, 0, 0}, {1, 3, 2, 0, 0, 0}, {1, 3, 4, 2, 0, 0}, {1, 3, 5, 4, 2, 0}, {1, 3, 5, 6, 4, 2}}
 
-        ' Despite its name, CarCount holds the number of ticked drivers.
-        CarCount = DriverListBox.CheckedItems.Count
+        TickedDriverCount = DriverListBox.CheckedItems.Count
         If FavouriteCar.Checked Then
-            Factor = CarCount
+            Factor = TickedDriverCount
         Else
             Factor = CarStack.Count
         End If
-        If Factor = 0 Or CarCount = 0 Then Exit Sub
+        If Factor = 0 Or TickedDriverCount = 0 Then Exit Sub
         ' Marshalls sit out each heat: 5 drivers, 4 cars and 2 marshalls give 3 positions.
-        If Factor > (CarCount - RaceMarshalls.Value) Then
-            Factor = CarCount - RaceMarshalls.Value
+        If Factor > (TickedDriverCount - RaceMarshalls.Value) Then
+            Factor = TickedDriverCount - RaceMarshalls.Value
         End If
         If Factor < 1 Then Exit Sub
         If Factor > 6 Then Factor = 6
-        DriverCount = Factor * CarCount
-        ' Always equals CarCount, one heat per driver.
+        DriverCount = Factor * TickedDriverCount
+        ' Always equals TickedDriverCount, one heat per driver.
         RowCount = DriverCount / Factor
         ' Column 0 is the race number, so positions are columns 1 to 6. A column Tag holds its car
         ' key, or Nothing when favourite cars are used.
@@ -106,8 +105,8 @@ Public Class frmEventWizard
             RaceGrid.Rows(Grid).Cells(0).Value = Grid + 1
             For Car = 0 To Factor - 1
                 Y = Grid + Car
-                While Y >= CarCount
-                    Y -= CarCount
+                While Y >= TickedDriverCount
+                    Y -= TickedDriverCount
                 End While
                 If EuroRotateCheckBox.Checked Then
                     RaceGrid.Rows(Grid).Cells(Modifier(Factor - 1, Car)).Value = DirectCast(DriverListBox.CheckedItems(Y), DBListItem).Name
@@ -171,7 +170,7 @@ Public Class frmEventWizard
         Dim FavouriteItem As New DBListItem
         If RaceGrid.Rows.Count = 0 Then Exit Sub
         Cursor.Current = Cursors.WaitCursor
-        Dim Driver, race, Car, CarID, Index, X, DriverID, mode, Duration, Track As Integer
+        Dim ControllerID, race, Car, CarID, Index, X, DriverID, mode, Duration, Track As Integer
         Dim MyCommand As SQLite.SQLiteCommand
         Dim RaceName As String
         Dim RaceParent As RaceTreeNode
@@ -231,16 +230,16 @@ Public Class frmEventWizard
                     ' drivers, where it is the driver's 1-based place among ticked drivers, so a
                     ' driver keeps one controller in every heat.
                     If (Not FavouriteCar.Checked) Or (DriverListBox.CheckedItems.Count > 6) Then
-                        Driver = Car
+                        ControllerID = Car
                     Else
                         For X = 0 To DriverListBox.CheckedItems.Count - 1 Step 1
                             If DirectCast(DriverListBox.CheckedItems(X), DBListItem).Key = DriverID Then
-                                Driver = X + 1
+                                ControllerID = X + 1
                                 Exit For
                             End If
                         Next
                     End If
-                    MyCommand.Parameters.Add("ControllerID", DbType.Int16).Value = Driver
+                    MyCommand.Parameters.Add("ControllerID", DbType.Int16).Value = ControllerID
                     MyCommand.Parameters.Add("DriverID", DbType.Int16).Value = DriverID
                     MyCommand.Parameters.Add("CarID", DbType.Int16).Value = CarID
                     MyCommand.Parameters.Add("StartFuel", DbType.Int16).Value = 100

@@ -62,14 +62,14 @@ Public Class frmPaceEdit
         Dim CurrentRaceStart As Date
         Dim PaceDuration As Decimal
         Dim FillObj As Fill
-        Dim UsageRow As DataRow
+        Dim CurrentTrack As DataRow
         Dim ThrottleValue As Integer
 
         If CarID > 0 And TrackID > 0 Then
             CurrentCar = MyDB.CarTable.Rows.Find(CarID)
-            UsageRow = MyDB.TrackTable.Rows.Find(TrackID)
-            If CurrentCar IsNot Nothing And UsageRow IsNot Nothing Then
-                ThrottleChart.GraphPane.Title.Text = "Pace Car Throttle Recordings for " & CurrentCar("NAME") & " on '" & UsageRow("NAME") & "'"
+            CurrentTrack = MyDB.TrackTable.Rows.Find(TrackID)
+            If CurrentCar IsNot Nothing And CurrentTrack IsNot Nothing Then
+                ThrottleChart.GraphPane.Title.Text = "Pace Car Throttle Recordings for " & CurrentCar("NAME") & " on '" & CurrentTrack("NAME") & "'"
             Else
                 ThrottleChart.GraphPane.Title.Text = "No Car or Track Selected"
             End If
@@ -678,7 +678,7 @@ Public Class frmPaceEdit
         MyBase.Show(frmMain.DockPanel, pLastDockState)
     End Sub
 
-    Private Sub frmTimer_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmPaceEdit_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing is cancelled and the form is hidden instead, so the instance and its state
         ' survive to be shown again.
         e.Cancel = True

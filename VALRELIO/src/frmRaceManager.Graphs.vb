@@ -30,7 +30,7 @@ Partial Public Class frmRaceManager
 
         Dim MaxLap As Decimal
         Dim MinLap As Decimal
-        Dim AvgLap As Decimal
+        Dim LapSum As Decimal
         Dim MaxGlobal As Decimal
         Dim MinGlobal As Decimal
         Dim AvgGlobal As Decimal
@@ -95,7 +95,7 @@ Partial Public Class frmRaceManager
                         Num += 1
                         MaxLap = 0
                         MinLap = 0
-                        AvgLap = 0
+                        LapSum = 0
 
                         y = 0
 
@@ -117,14 +117,14 @@ Partial Public Class frmRaceManager
                                 End If
                             End If
 
-                            AvgLap += LapRS("LapTime")
+                            LapSum += LapRS("LapTime")
                         End While
                         LapRS.Close()
                         ResultCmd.Dispose()
 
                         If y > 0 Then
                             ' Divides by every lap read, zero-time laps included.
-                            Avg = AvgLap / y
+                            Avg = LapSum / y
 
                         Else
                             Avg = 0
@@ -152,7 +152,7 @@ Partial Public Class frmRaceManager
                         ' weights each lap equally rather than averaging the per-entry averages.
                         ' For example, 2 laps totalling 122 s and 4 laps totalling 260 s give 382
                         ' / 6 = 63.67 s, not the mean of 61 and 65, which is 63.
-                        AvgFullGlobal += AvgLap
+                        AvgFullGlobal += LapSum
                         Total += y
                     End If
 
@@ -302,7 +302,7 @@ Partial Public Class frmRaceManager
         Dim Person As Integer
         Dim PointList As PointPairList
 
-        Dim MaxTotal As Decimal, Total As Decimal
+        Dim MaxTotal As Decimal, LapSeconds As Decimal
 
         Dim rcolor As New ColorSymbolRotator()
 
@@ -353,12 +353,12 @@ Partial Public Class frmRaceManager
                         ' ExecuteScalar gives Nothing when the entry has no row for this lap. That
                         ' converts to 0, so an entry with fewer laps gets an empty segment instead
                         ' of an error.
-                        Total = TotalTimeCmd.ExecuteScalar
+                        LapSeconds = TotalTimeCmd.ExecuteScalar
 
                         ' On the text Y axis, n (1, 2, 3...) places the bar at the nth ticked
-                        ' entry, and Total, the lap's own time, sets the segment length along X,
+                        ' entry, and LapSeconds, the lap's own time, sets the segment length along X,
                         ' so the stacked bar ends at the entry's race time.
-                        PointList.Add(Total, n)
+                        PointList.Add(LapSeconds, n)
                     End If
 
                 Next Person
