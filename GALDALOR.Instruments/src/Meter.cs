@@ -478,7 +478,7 @@ namespace GALDALOR.Instruments.LED
         /// </summary>
         private void InitializeComponent()
         {
-            ResourceManager radiatorLEDsControl = new ResourceManager(typeof(Meter));
+            ResourceManager resources = new ResourceManager(typeof(Meter));
             this.led1 = new GALDALOR.Instruments.LED.LED();
             this.ImageCollection1 = new GALDALOR.Instruments.Common.ImageCollection();
             ((System.ComponentModel.ISupportInitialize)(this.led1)).BeginInit();
@@ -535,7 +535,7 @@ namespace GALDALOR.Instruments.LED
             // 
             // ImageCollection1
             // 
-            this.ImageCollection1.DataStream = ((GALDALOR.Instruments.Common.XMLDataType)(radiatorLEDsControl.GetObject("ImageCollection1.DataStream")));
+            this.ImageCollection1.DataStream = ((GALDALOR.Instruments.Common.XMLDataType)(resources.GetObject("ImageCollection1.DataStream")));
             // 
             // Meter
             // 
