@@ -53,7 +53,7 @@ Public Class PitLaneTimer
 
     Public ReadOnly Property MovingTime() As Decimal
         Get
-            Return CType(TotalTime - StationaryTime, Decimal)
+            Return TotalTime - StationaryTime
         End Get
     End Property
 

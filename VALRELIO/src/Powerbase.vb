@@ -691,7 +691,7 @@ Public Class Powerbase
 
                     ' Bits 3 and up carry the report type, and the low three bits are dropped.
                     ' 0 is a plain time report, and &H8 to &H30 are laps for cars 1 to 6.
-                    thrcode = CType(readbuf(8) And Not &H7, Integer)
+                    thrcode = readbuf(8) And Not &H7
                     ' Converts the raw timer count to seconds at 6.4 µs per count, so a raw
                     ' value of 156250 gives 1.0 and 1000000 gives 6.4.
                     dt = CType(BitConverter.ToInt32(readbuf, 9) * 6.4 / 1000000, Decimal)

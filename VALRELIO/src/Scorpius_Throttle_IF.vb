@@ -164,7 +164,7 @@ Public Class ScorpiusThrottleIF
                                         ' Scales the raw 0-255 throttle to 0-63, which leaves bits
                                         ' 6 and 7 for the switch and full-brake flags. Raw 128
                                         ' gives Round(31.62) = 32.
-                                        NewThrottleValue(CarID) = CByte(Math.Round(CInt(RawThrottle(CarID)) / 255 * 63))
+                                        NewThrottleValue(CarID) = CByte(Math.Round(RawThrottle(CarID) / 255 * 63))
                                         If SwitchType(CarID) = 1 Then NewThrottleValue(CarID) = BitHandling.BitSet(CByte(NewThrottleValue(CarID)), 6, True)
                                         If Brake(CarID) = 255 Then NewThrottleValue(CarID) = BitHandling.BitSet(CByte(NewThrottleValue(CarID)), 7, True)
 
