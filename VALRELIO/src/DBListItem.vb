@@ -44,8 +44,7 @@ Public Class DBListItem
   ''' constructor.
   ''' </summary>
   Public Overrides Function ToString() As String
-    Dim s As String = pName
-    Return s
+    Return pName
   End Function
   ''' <summary>
   ''' Matches on Key only, whatever the names are. obj must not be Nothing, or reading its Key

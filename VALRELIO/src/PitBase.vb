@@ -268,7 +268,6 @@ Public Class PitBase
     ''' </summary>
     Private Sub PitProReadWriteWorker()
         Dim DataBuffer(255) As Byte
-        Dim [cByte] As Byte
         Dim AckByte As Byte
         Dim CarNumber As Integer
 
@@ -285,8 +284,7 @@ Public Class PitBase
 
                 ' This worker is the only consumer of WriteQueue.
                 Do While WriteQueue.Count > 0
-                    [cByte] = CType(WriteQueue.Consume(), Byte)
-                    DataBuffer(0) = [cByte]
+                    DataBuffer(0) = CType(WriteQueue.Consume(), Byte)
                     Try
                         SerialPort.Write(DataBuffer, 0, 1)
                     Catch ex As Exception

@@ -504,7 +504,6 @@ Public Class Powerbase
         Dim carid, thrcode As Integer, dataavail, id As Boolean
         Dim lapdata As PBData
 
-        Dim b As Byte
         Dim i As Integer, j As Integer, wc As WorkerMessageCodes, elapsedtime As Integer
         Dim handsetConnected(64) As Boolean, auxpkt As Boolean
         Dim dt As Decimal
@@ -579,8 +578,7 @@ Public Class Powerbase
                     If auxpkt Then
                         writebuf(I) = BitHandling.OnesComplement(Cars(I).AuxByte)
                     Else
-                        b = Cars(I).Throttle.Value
-                        writebuf(I) = BitHandling.OnesComplement(b)
+                        writebuf(I) = BitHandling.OnesComplement(Cars(I).Throttle.Value)
                     End If
                 Next I
 

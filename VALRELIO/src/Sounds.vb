@@ -43,9 +43,7 @@ Module Sounds
     Public Function IsSoundPlaying(ByVal sfile As String, ByVal duration As Long) As Boolean
 
         Dim timespan As TimeSpan
-        Dim t As Date
-        t = Now()
-        timespan = t.Subtract(LastSoundTime)
+        timespan = Now().Subtract(LastSoundTime)
         Select Case sfile
             Case "None"
                 ' A silenced cue never blocks a later one.
