@@ -519,7 +519,7 @@ Public Class Powerbase
             pClockOffset = 0
             pReadError = True
             ' Starts in the StartTimerCode state until a timer message replaces it.
-            pTimerState = 0 + &H80
+            pTimerState = CType(WorkerMessageCodes.StartTimerCode, Byte)
             For I = 0 To 5
                 ' Holds each car's last reported handset connection and starts all
                 ' disconnected.

@@ -73,7 +73,7 @@ Partial Public Class frmCars
         If IsDBNull(CarSource.Current("CHIPTYPE")) = False Then
             ChipType = CInt(CarSource.Current("CHIPTYPE"))
         Else
-            ChipType = 0
+            ChipType = Car.ChipTypes.Standard
         End If
 
         ' Null throttle fields fall back to Linear, mid 25, slope 1 and max 63, so the copy never

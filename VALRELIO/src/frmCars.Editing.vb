@@ -375,9 +375,9 @@ Partial Public Class frmCars
         CarSource.Current("SAFETYSPEED") = 15
         CarSource.Current("LAPSOUND") = ""
         CarSource.Current("CHIPTYPE") = Car.ChipTypes.Standard
-        ' The new car starts on profile 0, while the throttle values below are the stored values,
+        ' The new car starts on the Linear profile, while the throttle values below are the stored values,
         ' not knob positions.
-        CarSource.Current("THROTTLEPROFILE") = 0
+        CarSource.Current("THROTTLEPROFILE") = Throttle.ThrottleProfile.Linear
         CarSource.Current("THROTTLEMID") = 25
         CarSource.Current("THROTTLESLOPE") = 1
         CarSource.Current("THROTTLEMAX") = 63

@@ -23,10 +23,10 @@ Public Class frmEventWizard
         Next
         If TrackListBox.Items.Count > 0 Then TrackListBox.SelectedIndex = 0
         TypeListBox.Items.Clear()
-        TypeListBox.Items.Add(New DBListItem(2, "Endurance"))
-        TypeListBox.Items.Add(New DBListItem(1, "Grand Prix"))
-        TypeListBox.Items.Add(New DBListItem(3, "Pursuit"))
-        TypeListBox.Items.Add(New DBListItem(0, "Qualify"))
+        TypeListBox.Items.Add(New DBListItem(Race.TypeValues.Endurance, "Endurance"))
+        TypeListBox.Items.Add(New DBListItem(Race.TypeValues.GrandPrix, "Grand Prix"))
+        TypeListBox.Items.Add(New DBListItem(Race.TypeValues.Pursuit, "Pursuit"))
+        TypeListBox.Items.Add(New DBListItem(Race.TypeValues.Qualify, "Qualify"))
         ' The list is sorted, so index 1 is "Grand Prix" (key 1); the keys are the stored MODE
         ' values.
         TypeListBox.SelectedIndex = 1

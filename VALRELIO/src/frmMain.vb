@@ -905,7 +905,7 @@ Public Class frmMain
         ' Set the windows size and move it to the right place
         If MySettings.WindowSize.Height <> 0 Then Me.Size = MySettings.WindowSize
         If MySettings.WindowLocation.X <> 0 Then Me.Location = MySettings.WindowLocation
-        If MySettings.WindowState <> 0 Then Me.WindowState = MySettings.WindowState
+        If MySettings.WindowState <> FormWindowState.Normal Then Me.WindowState = MySettings.WindowState
 
 
         ' FreePractice is set here whether or not the powerbase connected.
