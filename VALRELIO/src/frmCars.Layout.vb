@@ -54,7 +54,7 @@ Partial Public Class frmCars
     ''' Only sets the flag and never clears it; the constructor starts it at False.
     ''' </summary>
     Private Sub Splitter_SplitterMoving(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterCancelEventArgs) _
-        Handles SplitContainerV.SplitterMoving, SplitContainerV.SplitterMoving
+        Handles SplitContainerV.SplitterMoving
         pSplitterMoving = True
     End Sub
 

@@ -46,7 +46,7 @@ Public Class frmLocators
     ''' in code in Load and Resize still raises SplitterMoved but is never written back to
     ''' MySettings.
     ''' </summary>
-    Private Sub Splitter_SplitterMoving(sender As Object, e As System.Windows.Forms.SplitterCancelEventArgs) Handles SplitContainerV.SplitterMoving, SplitContainerV.SplitterMoving
+    Private Sub Splitter_SplitterMoving(sender As Object, e As System.Windows.Forms.SplitterCancelEventArgs) Handles SplitContainerV.SplitterMoving
         pSplitterMoving = True
     End Sub
     Private Sub Splitter_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs) Handles SplitContainerV.SplitterMoved

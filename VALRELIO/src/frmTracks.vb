@@ -34,7 +34,7 @@ Public Class frmTracks
         End If
     End Sub
 
-    Private Sub Splitter_SplitterMoving(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterCancelEventArgs) Handles SplitContainerV.SplitterMoving, SplitContainerV.SplitterMoving
+    Private Sub Splitter_SplitterMoving(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterCancelEventArgs) Handles SplitContainerV.SplitterMoving
         pSplitterMoving = True
     End Sub
 
