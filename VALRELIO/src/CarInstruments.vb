@@ -223,7 +223,7 @@ Public Class CarInstruments
 
     Property Pitlane() As Boolean
         Get
-            Return PitLed.Value = 1 AndAlso PitLed.Value <> 0
+            Return PitLed.Value = 1
         End Get
         Set(value As Boolean)
             ' DiffTime and the pit timer share one spot, so exactly one is visible.
