@@ -27,6 +27,7 @@ Public Class BluetoothThrottle
     Private BuzzPause As Integer
     Private ReadTimeoutTimer As System.Timers.Timer
     Private ReadTimeoutCount As Integer
+    Private TimeoutDisconnect As Integer
     Private StreamMode As Boolean
     Private ReadBuffer As Queue(Of Byte)
 
@@ -56,13 +57,14 @@ Public Class BluetoothThrottle
         Dim throttleval As Byte
 
         ' LastReconnect starts at year 1, so the first reconnect attempt is not held back 15 s.
-        If InRange() = True Then Client_Connect()
         Dim LastReconnect As Date = New Date(0)
         ' Must stay paired with timeEndPeriod after the loop.
         MultiMediaTimer.timeBeginPeriod(1)
         Dim lastsend As Long = MultiMediaTimer.timeGetTime()
         Try
+            If InRange() = True Then Client_Connect()
             While True
+                If Interlocked.Exchange(TimeoutDisconnect, 0) = 1 Then Client_Disconnect()
                 If Not Client Is Nothing AndAlso Client.Connected = True Then
                     ' Check for messages from the main thread
                     If WorkerMessageQueue.Count > 0 Then
@@ -81,7 +83,7 @@ Public Class BluetoothThrottle
                                     Client.GetStream().WriteByte(3)
                                     ' Sent one byte per character and zero-terminated. Characters
                                     ' above code 255 make Convert.ToByte throw OverflowException,
-                                    ' which the IOException handler does not catch.
+                                    ' which ends the command at that character.
                                     For cnt As Integer = 0 To BluetoothName.Length - 1
                                         Client.GetStream().WriteByte(Convert.ToByte(BluetoothName.Chars(cnt)))
                                     Next
@@ -100,6 +102,8 @@ Public Class BluetoothThrottle
                             End Select
                         Catch ex As System.IO.IOException
                             'connection fault, ignore and let client get resyncd as usual
+                        Catch ex As System.OverflowException
+                            'value does not fit in a byte, command dropped
                         End Try
                     End If
 
@@ -281,7 +285,7 @@ Public Class BluetoothThrottle
         If ReadTimeoutCount >= 9 Then
             'close connection
             RaiseEvent ThrottleConnectedChanged(Throttle.ThrottleTypes.Bluetooth, CarID, False)
-            Client_Disconnect()
+            Interlocked.Exchange(TimeoutDisconnect, 1)
         Else
             ' Reset to 0 only when a 255 is read or on connect.
             ReadTimeoutCount += 1
@@ -360,6 +364,8 @@ Public Class BluetoothThrottle
                     Me.WorkerThread.Interrupt()
                     System.Threading.Thread.Sleep(2)
                 Loop
+                ReadTimeoutTimer.Stop()
+                ReadTimeoutTimer.Dispose()
                 RaiseEvent ThrottleConnectedChanged(Throttle.ThrottleTypes.Bluetooth, CarID, False)
                 Client_Disconnect()
             End If
