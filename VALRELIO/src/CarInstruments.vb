@@ -78,8 +78,8 @@ Public Class CarInstruments
         KERSLeds.Height = FuelGauge.Height - PitLed.Height - 5
 
         PitCounter.Top = FuelGauge.Top
-        PitCounter.Left = FuelGauge.Right - PitCounter.Width
         PitCounter.Width = ins_w / 6
+        PitCounter.Left = FuelGauge.Right - PitCounter.Width
         PitCounter.Height = ins_h / 3
 
         '*******************************************************************
