@@ -862,7 +862,9 @@ Class Database
                     Try
                         cImageBA = DBrow("PICTURE")
                         cImageMS = New System.IO.MemoryStream(cImageBA)
-                        cImage = New System.Drawing.Bitmap(cImageMS)
+                        Using cImageTmp As New System.Drawing.Bitmap(cImageMS)
+                            cImage = New System.Drawing.Bitmap(cImageTmp)
+                        End Using
                         c.CarPicture = cImage
                         cImageMS.Dispose()
                     Catch ex As Exception
@@ -913,7 +915,9 @@ Class Database
                     Try
                         cImageBA = DBrow("PICTURE")
                         cImageMS = New System.IO.MemoryStream(cImageBA)
-                        cImage = New System.Drawing.Bitmap(cImageMS)
+                        Using cImageTmp As New System.Drawing.Bitmap(cImageMS)
+                            cImage = New System.Drawing.Bitmap(cImageTmp)
+                        End Using
                         c.DriverPicture = cImage
                         cImageMS.Dispose()
                     Catch ex As Exception
