@@ -43,6 +43,7 @@ Public Class WindowsDllTests
             Dim reds = {8, 7, 6, 5, 4}
             MySettings.Red1 = 8 : MySettings.Red2 = 7 : MySettings.Red3 = 6 : MySettings.Red4 = 5 : MySettings.Red5 = 4
             Dim lights As Lights = MyRace.RaceLights
+            Assert.Equal({0, 1, 2, 3, 4}, {lights.Red1, lights.Red2, lights.Red3, lights.Red4, lights.Red5}.Select(Function(r) lights.TableLayoutPanel.GetPositionFromControl(r).Column))
             lights.AllOff()
             For n As Integer = 1 To 5
                 Dim k As Integer = n
