@@ -256,6 +256,8 @@ Public Class Lights
                         Call pSerialport.Close()
                     End If
                 Catch Ex As Exception
+                Finally
+                    If pSerialport.IsOpen Then Call pSerialport.Close()
                 End Try
         End Select
     End Sub
