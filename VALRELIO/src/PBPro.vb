@@ -62,10 +62,9 @@ Module PbPro
             Case Race.TypeValues.Endurance
                 packet.Buffer(1) = &H1
                 ' The 959 cap keeps minutes at 15 or less so they fit one hex digit. s comes from
-                ' the uncapped duration, so 1000 or more gives a tens value of 10 or more and the
-                ' byte assignment overflows.
+                ' the same capped duration, so its tens value stays at 5 or less.
                 m = Math.Truncate(Math.Min(duration, 959) / 60)
-                s = duration - 60 * m
+                s = Math.Min(duration, 959) - 60 * m
                 ' Minutes go in one hex digit and tens of seconds in the low nibble. Units of
                 ' seconds go in the high nibble of the next byte. For example, 125 gives m = 2, s
                 ' = 5 and bytes &H20, &H50.
@@ -74,14 +73,14 @@ Module PbPro
             Case Race.TypeValues.Pursuit
                 packet.Buffer(1) = &H3
                 m = Math.Truncate(Math.Min(duration, 959) / 60)
-                s = duration - 60 * m
+                s = Math.Min(duration, 959) - 60 * m
                 packet.Buffer(4) = Val("&H" & m.ToString("X") & Math.Truncate(s / 10))  '10s of minutes and minutes
                 packet.Buffer(5) = Val("&H" & (s * 10 - Math.Truncate(s / 10) * 100))  'units of seconds
                 packet.Buffer(3) = BitHandling.BitSet(packet.Buffer(3), 5, True)
             Case Race.TypeValues.Qualify
                 packet.Buffer(1) = &H4
                 m = Math.Truncate(Math.Min(duration, 959) / 60)
-                s = duration - 60 * m
+                s = Math.Min(duration, 959) - 60 * m
                 packet.Buffer(4) = Val("&H" & m.ToString("X") & Math.Truncate(s / 10))  '10s of minutes and minutes
                 packet.Buffer(5) = Val("&H" & (s * 10 - Math.Truncate(s / 10) * 100))  'units of seconds
         End Select

@@ -29,6 +29,30 @@ Public Class SerialDeviceTests
         End Try
     End Sub
 
+    ' A Powerbase Pro set for an endurance race of 20 minutes gets the longest time it holds, 15:59.
+    <Fact>
+    Public Sub PBProLongEnduranceRaceIsSetAtItsLongestTime()
+        Globals.CreateObjects()
+        If MyTraceFile Is Nothing Then MyTraceFile = New TraceFile
+        Dim sim As Process = Simulators.Start("stubs/serial/sim.py", "--no-auto pbpro=" & Link("pbpro"), "ready")
+        Dim configs As New Concurrent.BlockingCollection(Of String)
+        AddHandler sim.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing AndAlso e.Data.Contains("race config") Then configs.Add(e.Data)
+        Try
+            MyPB.PBType = Powerbase.PowerbaseType.PBPro
+            MyPB.PortName = Link("pbpro")
+            Assert.True(Simulators.OpenWithin(Function() MyPB.Open()))
+            PbPro.SetRaceMode(MyPB, Race.TypeValues.Endurance, 1200, False, False, RegistrySettings.PowerEndTypes.Normal, False, False)
+            Dim config As String = Nothing
+            Assert.True(configs.TryTake(config, 3000))
+            Assert.EndsWith("time f5 90", config)
+        Finally
+            MyPB.Close()
+            Simulators.Stop(sim, "quit")
+            MyPacers.KillWorker()
+            MyThrottleProcessor.Close()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub PitProHitReachesDataReceivedForItsCar()
         Dim pit As New PitBase
