@@ -114,12 +114,14 @@ Public Class PaceThrottle
         ' The timer's Tag holds the slot ID.
         Dim tmr As System.Windows.Forms.Timer = sender
 
+        SyncLock pRecordingCar
         If pRecordingCar.Contains("C" & tmr.Tag) Then
 
             pTempData(tmr.Tag).Clear()
             pRecordingCar.Remove("C" & tmr.Tag)
 
         End If
+        End SyncLock
 
         tmr.Enabled = False
 
@@ -140,6 +142,7 @@ Public Class PaceThrottle
 
                 Dim g As RecordedData = RecordedDataQueue.Consume
 
+                SyncLock pRecordingCar
                 If g.ExitFlag Then
                     Exit Sub
                 ElseIf g.LapFlag Then
@@ -148,9 +151,11 @@ Public Class PaceThrottle
                     ' first marker merely starts buffering and only whole laps are kept.
                     If pRecordingCar.Contains("C" & g.ID) And pTempData(g.ID).Rows.Count > 0 Then
 
+                        SyncLock pPaceData
                         For Each objTemp In pTempData(g.ID).Rows
                             pPaceData.ImportRow(objTemp)
                         Next
+                        End SyncLock
 
                         If Not pModifiedCar.Contains("C" & g.CarID) Then
                             pModifiedCar.Add(g.CarID, "C" & g.CarID)
@@ -196,6 +201,7 @@ Public Class PaceThrottle
                     End If
 
                 End If
+                End SyncLock
 
             Else
                 ' The queue is polled, so an empty queue costs one 15 ms wait.
@@ -235,6 +241,7 @@ Public Class PaceThrottle
         ' Rows with ID 0 form a profile that overrides the recorded laps. Its lookup needs an
         ' exact offset on a 1/40 s grid, e.g. 1.013 becomes 40.52, which rounds to 41, giving
         ' 1.025.
+        SyncLock pPaceData
         If pPaceData.Compute("COUNT(ID)", String.Format("ID=0 AND CarID={0} AND TrackID={1}", car, track)) > 0 Then
 
             sqlSearch = String.Format(ci, "ID=0 AND CarID={0} AND TrackID={1} AND TimeOffset={2}", car, track, Decimal.Divide(Math.Round(timeoffset * 40), 40))
@@ -267,6 +274,7 @@ Public Class PaceThrottle
             End Try
 
         End If
+        End SyncLock
 
         If IsDBNull(rv) OrElse rv = 0 Then
             Return 0
@@ -336,6 +344,7 @@ Public Class PaceThrottle
     ''' </summary>
     Public Sub Normalise(c As Integer, t As Integer)
 
+        SyncLock pPaceData
         Try
 
             Dim AveMax As Decimal = GetAveTime(c, t)
@@ -355,7 +364,7 @@ Public Class PaceThrottle
                 Dim s As DataRow
                 For Each s In normal
                     s.Item("TimeOffset") /= localmax
-                    s.Item("Throttle") *= localmax
+                    s.Item("Throttle") = Math.Min(CDec(s.Item("Throttle")) * localmax, 63D)
                 Next
 
             Next
@@ -363,6 +372,7 @@ Public Class PaceThrottle
         Catch ex As Exception
 
         End Try
+        End SyncLock
 
     End Sub
 
