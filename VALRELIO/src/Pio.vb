@@ -6,10 +6,16 @@ Public Class PIO
     ''' </summary>
     Public Declare Sub PortOut Lib "IO.DLL" (ByVal Port As Integer, ByVal Data As Byte)
     Public Declare Sub PortWordOut Lib "IO.DLL" (ByVal Port As Integer, ByVal Data As Integer)
-    Public Declare Sub PortDWordOut Lib "IO.DLL" (ByVal Port As Integer, ByVal Data As Int64)
+    Private Declare Sub PortDWordOut32 Lib "IO.DLL" Alias "PortDWordOut" (ByVal Port As Integer, ByVal Data As UInteger)
+    Public Shared Sub PortDWordOut(ByVal Port As Integer, ByVal Data As Int64)
+        PortDWordOut32(Port, CUInt(Data And &HFFFFFFFFL))
+    End Sub
     Public Declare Function PortIn Lib "IO.DLL" (ByVal Port As Integer) As Byte
     Public Declare Function PortWordIn Lib "IO.DLL" (ByVal Port As Integer) As Integer
-    Public Declare Function PortDWordIn Lib "IO.DLL" (ByVal Port As Integer) As Int64
+    Private Declare Function PortDWordIn32 Lib "IO.DLL" Alias "PortDWordIn" (ByVal Port As Integer) As UInteger
+    Public Shared Function PortDWordIn(ByVal Port As Integer) As Int64
+        Return CLng(PortDWordIn32(Port))
+    End Function
     Public Declare Sub SetPortBit Lib "IO.DLL" (ByVal Port As Integer, ByVal Bit As Byte)
     Public Declare Sub ClrPortBit Lib "IO.DLL" (ByVal Port As Integer, ByVal Bit As Byte)
     Public Declare Sub NotPortBit Lib "IO.DLL" (ByVal Port As Integer, ByVal Bit As Byte)
