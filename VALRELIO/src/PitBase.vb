@@ -249,6 +249,9 @@ Public Class PitBase
 
                 Catch ex As UnauthorizedAccessException
                     ReOpen()
+
+                Catch ex As InvalidOperationException
+                    ReOpen()
                 End Try
 
                 ' Paces polling and is the usual point where Close's interrupt arrives.
@@ -306,6 +309,9 @@ Public Class PitBase
                     ReOpen()
 
                 Catch ex As UnauthorizedAccessException
+                    ReOpen()
+
+                Catch ex As InvalidOperationException
                     ReOpen()
 
                 End Try

@@ -431,6 +431,9 @@ Public Class Powerbase
                 Catch ex As System.UnauthorizedAccessException
                     ReOpen()
                     pReadError = True
+                Catch ex As InvalidOperationException
+                    ReOpen()
+                    pReadError = True
                 End Try
 
                 If dataavail Then
@@ -659,6 +662,10 @@ Public Class Powerbase
                     pReadError = True
                 Catch ex As System.UnauthorizedAccessException
                     frmSyslog.AddText(frmSyslog.EventTypes.Powerbase, "Unauthorized access exception")
+                    ReOpen()
+                    pReadError = True
+                Catch ex As InvalidOperationException
+                    frmSyslog.AddText(frmSyslog.EventTypes.Powerbase, "Invalid operation exception")
                     ReOpen()
                     pReadError = True
                 End Try
