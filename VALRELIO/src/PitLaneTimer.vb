@@ -104,6 +104,7 @@ Public Class PitLaneTimer
             ' Adds the open stationary span before the total is frozen.
             If pTimerStatus = TimerStatus.TimerStationary Then
                 pStationaryTime += Now.Subtract(pStationaryStart).TotalSeconds
+                pTimerStatus = TimerStatus.TimerMoving
             End If
             pTotalTime = CType(Now.Subtract(pTimerStart).TotalSeconds, Decimal)
             DisplayTimer.Stop()

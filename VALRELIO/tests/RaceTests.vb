@@ -90,6 +90,25 @@ Public Class RaceTests
         End Try
     End Sub
 
+    ' A pit stop timer stopped while the car stands keeps its times, so a stop is not read later
+    ' as a negative moving time.
+    <Fact>
+    Public Sub PitTimerStoppedWhileStandingKeepsItsTimes()
+        Open()
+        Try
+            Dim t As PitLaneTimer = MyCars(1).Instruments.PitLaneTimer
+            t.StartTimer()
+            t.TimerStationary()
+            t.StopTimer()
+            Dim stationary As Decimal = t.StationaryTime
+            Threading.Thread.Sleep(50)
+            Assert.Equal(stationary, t.StationaryTime)
+            Assert.True(t.MovingTime >= 0)
+        Finally
+            Close()
+        End Try
+    End Sub
+
     ' A throttle's track-call button pauses the race; a second press resumes it after the restart wait.
     <Fact>
     Public Sub TrackCallButtonPausesAndResumes()
