@@ -739,7 +739,7 @@ Public Class Powerbase
                 elapsedtime = CInt(33 - pWriteReadTime)
 
                 If elapsedtime > 0 Then Threading.Thread.Sleep(elapsedtime)
-                pClockTime += elapsedtime / 1000
+                If elapsedtime > 0 Then pClockTime += elapsedtime / 1000
             End While
 
         Catch ex As Threading.ThreadInterruptedException
