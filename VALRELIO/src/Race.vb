@@ -604,17 +604,16 @@ Public Class Race
                         If p < t AndAlso p > 0 AndAlso t > 0 Then
                             i.PenaltyCount += 1
                         End If
-                        ' The rebuild makes the track call order match the running order, so one
-                        ' overtake is penalised once, not on every recalculation.
-                        UpdateTrackCallOrder()
                     Else
                         ' Cars not yet listed, such as those just out of the pits, are added at
                         ' their running position.
                         pCarsTrackCallOrder.Add(i)
-                        UpdateTrackCallOrder()
                     End If
                 End If
             Next
+            ' The rebuild makes the track call order match the running order, so one
+            ' overtake is penalised once, not on every recalculation.
+            UpdateTrackCallOrder()
         End If
     End Sub
     ''' <summary>

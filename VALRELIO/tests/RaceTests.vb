@@ -90,6 +90,24 @@ Public Class RaceTests
         End Try
     End Sub
 
+    ' Under a track call, car 3 passing car 2 behind the leader is penalised, and no other car is.
+    <Fact>
+    Public Sub PassingUnderATrackCallIsPenalisedBehindTheLeader()
+        Open()
+        Try
+            MySettings.PenaltyTrackCallOvertaking = True
+            StartAt(0D)
+            Report(1D, 2D, 3D)
+            Report(10D)
+            MyRace.TrackCall = True
+            MyRace.Calculate()
+            Report(0, 0, 12D)
+            Assert.Equal({0, 0, 1}, MyCars.Cast(Of Car).Take(3).Select(Function(c) c.PenaltyCount).ToArray())
+        Finally
+            Close()
+        End Try
+    End Sub
+
     ' A pit stop timer stopped while the car stands keeps its times, so a stop is not read later
     ' as a negative moving time.
     <Fact>
