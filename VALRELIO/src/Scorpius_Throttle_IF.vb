@@ -184,6 +184,8 @@ Public Class ScorpiusThrottleIF
                     ReOpen()
                 Catch ex As UnauthorizedAccessException
                     ReOpen()
+                Catch ex As InvalidOperationException
+                    ReOpen()
                 End Try
 
                 ' check for Throttle Timeout
