@@ -474,7 +474,7 @@ Public Class Throttle
                         End If
                     End If
                 Else
-                    pThrottleMid = pCar.PaceCarSpeed + pCar.PaceCarSpeedAdj
+                    pThrottleMid = Math.Min(63, Math.Max(0, pCar.PaceCarSpeed + pCar.PaceCarSpeedAdj))
                     pBrakeMid = False
                     If pCar.PaceCarLaneChange Then
                         ' Rnd is drawn on every read, so a lane change is requested on that
