@@ -74,8 +74,9 @@ Public Class ThrottleProcessor
             ThrottleData.SwitchValue = SwitchValue
 
             ' After Close the queue is Nothing, so late readings are discarded.
-            If Not ThrottleQueue Is Nothing Then
-                ThrottleQueue.Produce(ThrottleData)
+            Dim Queue As ProducerConsumer = ThrottleQueue
+            If Not Queue Is Nothing Then
+                Queue.Produce(ThrottleData)
             End If
 
         End If
@@ -106,8 +107,9 @@ Public Class ThrottleProcessor
                 ThrottleData.BrakeValue = 0
                 ThrottleData.SwitchValue = False
 
-                If Not ThrottleQueue Is Nothing Then
-                    ThrottleQueue.Produce(ThrottleData)
+                Dim Queue As ProducerConsumer = ThrottleQueue
+                If Not Queue Is Nothing Then
+                    Queue.Produce(ThrottleData)
                 End If
 
             End If
