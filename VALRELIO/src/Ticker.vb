@@ -83,12 +83,12 @@ Public Class Ticker
 
         If Me.ClientRectangle.Width > 0 And Me.ClientRectangle.Height > 0 Then
 
+            ' With no items nothing is drawn, and pCurrentX is not advanced either.
+            If pItems.Count = 0 Then Exit Sub
+
             bt = New Bitmap(Me.ClientSize.Width, Me.ClientSize.Height)
             g = Graphics.FromImage(bt)
             g2 = Me.CreateGraphics
-
-            ' With no items nothing is drawn, and pCurrentX is not advanced either.
-            If pItems.Count = 0 Then Exit Sub
             totalwidth = 0
 
             'work out how many items we can fit per screen
@@ -98,6 +98,7 @@ Public Class Ticker
                 fontsize = CInt(Math.Max(Height * 0.9, 1))
                 font = New System.Drawing.Font(item.FontName, fontsize, item.FontStyle, GraphicsUnit.Pixel)
                 itemwidth = CInt(g.MeasureString(item.Text, font).Width)
+                font.Dispose()
                 totalwidth += (itemwidth + pSpacing)
             Next
 
@@ -120,10 +121,14 @@ Public Class Ticker
                     font = New System.Drawing.Font(item.FontName, fontsize, item.FontStyle, GraphicsUnit.Pixel)
                     g.DrawString(item.Text, font, item.Brush, drawingX, 0)
                     drawingX = CInt(drawingX + (g.MeasureString(item.Text, font).Width + pSpacing))
+                    font.Dispose()
                 Next
             Next
 
             g2.DrawImageUnscaled(bt, 0, 0)
+            g2.Dispose()
+            g.Dispose()
+            bt.Dispose()
 
         End If
 
