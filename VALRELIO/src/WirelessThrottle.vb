@@ -66,7 +66,7 @@ Partial Public Class WirelessThrottle
                             Client.GetStream.WriteByte(3)
                             ' Each character is sent as one byte, and a zero byte ends the name.
                             For i = 0 To BluetoothName.Length - 1
-                                Client.GetStream.WriteByte(Convert.ToByte(BluetoothName(i)))
+                                Client.GetStream.WriteByte(If(AscW(BluetoothName(i)) > 255, CByte(63), Convert.ToByte(BluetoothName(i))))
                             Next
                             Client.GetStream.WriteByte(0)
                         End If
@@ -82,12 +82,12 @@ Partial Public Class WirelessThrottle
             PrevTime = timeGetTime
 
             If Client IsNot Nothing AndAlso Client.Connected Then
-                Client.GetStream.Flush()
-                Client.GetStream.WriteByte(255)
-                Client.GetStream.WriteByte(0)
+                Try
+                    Client.GetStream.Flush()
+                    Client.GetStream.WriteByte(255)
+                    Client.GetStream.WriteByte(0)
 
                 'Потом подождать ответ с таймаутом
-                Try
                     ' Uses the 100 ms ReadTimeout set on connect. A timeout throws, and so does
                     ' CByte on the -1 returned at end of stream; both land in the Catch.
                     Dim read As Byte = CByte(Client.GetStream().ReadByte())
