@@ -256,7 +256,7 @@ Public Class csMusicLibrary
             Dim rStringCom As String
             rStringCom = "status song mode"
             ' get MCI data
-            result = mciSendString(rStringCom, rString, 128, 0)
+            result = mciSendString(rStringCom, rString, Len(rString) + 1, 0)
             If rString = "playing" Then
                 _isPlaying = True
             Else
