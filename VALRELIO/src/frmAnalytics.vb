@@ -177,8 +177,8 @@ Public Class frmAnalytics
                 ' empty or text cells after the numbers.
                 Grid1.GridCellSortComparer = New CellComparer()
 
-                If Not Grid1.ColumnsHierarchy.Items(0) Is Nothing Then
-                    If Not Grid1.ColumnsHierarchy.Items(0).SummaryItems(0) Is Nothing Then
+                If Grid1.ColumnsHierarchy.Items.Count > 0 Then
+                    If Grid1.ColumnsHierarchy.Items(0).SummaryItems.Count > 0 Then
                         Grid1.RowsHierarchy.SortBy(Grid1.ColumnsHierarchy.Items(0).SummaryItems(0), VIBlend.WinForms.DataGridView.SortingDirection.Ascending)
                     End If
                 End If
