@@ -61,7 +61,9 @@ Partial Public Class frmCars
                             ' fall into the Catch below.
                             ImageData = CarSource.Current!PICTURE
                             Dim ms As New MemoryStream(ImageData)
-                            Dim img As Bitmap = New Bitmap(ms)                        ' <<------ PIcture form load
+                            Dim src As Bitmap = New Bitmap(ms)                        ' <<------ PIcture form load
+                            Dim img As Bitmap = New Bitmap(src)
+                            src.Dispose()
                             ' The old image is disposed before the new one replaces it, so
                             ' switching between cars does not leave earlier bitmaps undisposed.
                             If CarPicture.Image IsNot Nothing Then
@@ -73,10 +75,12 @@ Partial Public Class frmCars
                             ' Unreadable picture data is cleared from the row and the blank
                             ' resource is shown instead.
                             CarSource.Current!PICTURE = Nothing
+                            If CarPicture.Image IsNot Nothing Then CarPicture.Image.Dispose()
                             CarPicture.Image = My.Resources.ImageBlank
                         End Try
 
                     Else
+                        If CarPicture.Image IsNot Nothing Then CarPicture.Image.Dispose()
                         CarPicture.Image = My.Resources.ImageBlank
                     End If
 

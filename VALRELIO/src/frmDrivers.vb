@@ -97,15 +97,19 @@ Public Class frmDrivers
             If IsDBNull(DriverSource.Current("PICTURE")) = False Then
                 Try
                     Dim ms As New System.IO.MemoryStream(CType(DriverSource.Current("PICTURE"), Byte()))
-                    Dim img As Bitmap = New Bitmap(ms)
+                    Dim src As Bitmap = New Bitmap(ms)
+                    Dim img As Bitmap = New Bitmap(src)
+                    src.Dispose()
                     If DriverPicture.Image IsNot Nothing Then DriverPicture.Image.Dispose()
                     DriverPicture.Image = img
                     ms.Dispose()
                 Catch ex As Exception
                     DriverSource.Current("PICTURE") = DBNull.Value
+                    If DriverPicture.Image IsNot Nothing Then DriverPicture.Image.Dispose()
                     DriverPicture.Image = My.Resources.ImageBlank
                 End Try
             Else
+                If DriverPicture.Image IsNot Nothing Then DriverPicture.Image.Dispose()
                 DriverPicture.Image = My.Resources.ImageBlank
             End If
 
