@@ -54,6 +54,7 @@ Partial Public Class frmCars
                     Dim oSourceImage As New Bitmap(OpenFileDialog.FileName)
                     ' The stored and shown image is the resized copy, not the chosen file.
                     Dim oResizedImage As Bitmap = ResizeImage(oSourceImage, New Drawing.Size(400, 400), True)
+                    oSourceImage.Dispose()
                     ' The old image is released before it is replaced, so its GDI handle isn't
                     ' held.
                     If (Not CarPicture.Image Is Nothing) Then CarPicture.Image.Dispose()
@@ -61,7 +62,7 @@ Partial Public Class frmCars
                     Dim ms As New System.IO.MemoryStream
                     oResizedImage.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
                     ' The record keeps the JPEG bytes of the resized image.
-                    CarSource.Current("PICTURE") = ms.GetBuffer
+                    CarSource.Current("PICTURE") = ms.ToArray
                     ms.Dispose()
                     CarSource.EndEdit()
                     UpdateCarSettings()

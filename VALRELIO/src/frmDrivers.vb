@@ -214,11 +214,12 @@ Public Class frmDrivers
                 Try
                     Dim oSourceImage As New Bitmap(OpenFileDialog.FileName)
                     Dim oResizedImage As Bitmap = ResizeImage(oSourceImage, New Drawing.Size(400, 400), True)
+                    oSourceImage.Dispose()
                     If (Not DriverPicture.Image Is Nothing) Then DriverPicture.Image.Dispose()
                     DriverPicture.Image = oResizedImage
                     Dim ms As New System.IO.MemoryStream
                     oResizedImage.Save(ms, System.Drawing.Imaging.ImageFormat.Jpeg)
-                    DriverSource.Current("PICTURE") = ms.GetBuffer
+                    DriverSource.Current("PICTURE") = ms.ToArray
                     ms.Dispose()
                     DriverSource.EndEdit()
                     UpdateDriverSettings()
