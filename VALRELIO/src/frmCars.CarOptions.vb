@@ -380,8 +380,8 @@ Partial Public Class frmCars
         ThrottleGraph.GraphPane.YAxis.Scale.MinorStep = 5
 
         ThrottleGraph.GraphPane.XAxis.Scale.Max = 63
-        ' With the minimum at 3, the points for chip steps 0 to 2 fall left of the visible axis.
-        ThrottleGraph.GraphPane.XAxis.Scale.Min = 3
+        ' With the minimum at 0, the points for every chip step from 0 to 63 are on the visible axis.
+        ThrottleGraph.GraphPane.XAxis.Scale.Min = 0
         ThrottleGraph.GraphPane.YAxis.Scale.Max = 63
         ThrottleGraph.GraphPane.YAxis.Scale.Min = 0
 
