@@ -146,9 +146,12 @@ Public Class frmEventWizard
             End If
         End If
     End Sub
-    Private Sub DriverListBox_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles DriverListBox.SelectedIndexChanged
-        ClearGrid()
-        RoundRobin()
+    Private Sub DriverListBox_ItemCheck(sender As System.Object, e As System.EventArgs) Handles DriverListBox.ItemCheck
+        ' ItemCheck fires before CheckedItems changes, so the grid is rebuilt once the check applies.
+        Me.BeginInvoke(New MethodInvoker(Sub()
+                                             ClearGrid()
+                                             RoundRobin()
+                                         End Sub))
     End Sub
     Private Sub EuroRotateCheckBox_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles EuroRotateCheckBox.CheckedChanged
         ClearGrid()
