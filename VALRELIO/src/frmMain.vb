@@ -108,6 +108,7 @@ Public Class frmMain
     Private Sub ToolStripConnectButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripConnectButton.Click
         If ToolStripConnectButton.Checked Then
             PBConnect()
+            If Not MyPB.IsOpen Then ToolStripConnectButton.Checked = False
         Else
             PBDisconnect()
         End If
@@ -466,14 +467,17 @@ Public Class frmMain
                 ' an existing one.
                 If IO.File.Exists(strFilename) Then IO.File.Delete(strFilename)
                 Dim SQLconn As New System.Data.SQLite.SQLiteConnection("Data Source=" + strFilename)
-                SQLconn.Open()
-                Dim SQLcmd As System.Data.SQLite.SQLiteCommand
-                SQLcmd = SQLconn.CreateCommand
-                SQLcmd.CommandText = My.Resources.valrelio_db3
-                SQLcmd.ExecuteNonQuery()
-                SQLcmd.Dispose()
-                SQLconn.Close()
-                SQLconn.Dispose()
+                Dim SQLcmd As System.Data.SQLite.SQLiteCommand = Nothing
+                Try
+                    SQLconn.Open()
+                    SQLcmd = SQLconn.CreateCommand
+                    SQLcmd.CommandText = My.Resources.valrelio_db3
+                    SQLcmd.ExecuteNonQuery()
+                Finally
+                    If SQLcmd IsNot Nothing Then SQLcmd.Dispose()
+                    SQLconn.Close()
+                    SQLconn.Dispose()
+                End Try
                 ' If opening fails, the label shows "None" but the previous DBFile setting is
                 ' kept. The windows reload either way.
                 If MyDB.Open(strFilename) Then
