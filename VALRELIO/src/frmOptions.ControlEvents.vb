@@ -148,7 +148,7 @@ Partial Public Class frmOptions
         Else
             Penalty3EndAmt.Enabled = True
             Penalty3Action.Enabled = True
-            Penalty3Time.Enabled = True
+            Penalty3Time.Enabled = (Penalty3Action.Text <> "Drive through")
 
         End If
     End Sub
