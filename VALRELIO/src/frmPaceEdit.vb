@@ -117,9 +117,9 @@ Public Class frmPaceEdit
         ' into curves.
         PaceDataRows = MyDB.Pacers.PaceData.Select(String.Format("ID>0 AND CarID={0} AND TrackID={1}", CarID, TrackID), "RaceStart ASC, LapID ASC, TimeOffset ASC")
 
-        ' Needs at least two rows. With exactly one recorded row, no lap curve is drawn and the
+        ' Needs at least one row. With no recorded rows, no lap curve is drawn and the
         ' recorded-data buttons are disabled.
-        If PaceDataRows.GetUpperBound(0) > 0 Then
+        If PaceDataRows.GetUpperBound(0) >= 0 Then
 
             ' Sentinel values that no row matches, so the first row always starts a new curve.
             ' myPointList stays Nothing so nothing is flushed before it.
@@ -392,7 +392,9 @@ Public Class frmPaceEdit
             ' If the mouse button is not pressed, see if the mouse is hovered on a CurveItem.
             ' If the mouse is hovered on a CurveItem, then change the cursor
 
-            ThrottleChart.GraphPane.FindNearestObject(e.Location, Me.CreateGraphics, p, ptIndex)
+            Using g As Graphics = Me.CreateGraphics
+                ThrottleChart.GraphPane.FindNearestObject(e.Location, g, p, ptIndex)
+            End Using
 
             If p IsNot Nothing Then
                 If p.GetType Is GetType(LineObj) Then
@@ -428,7 +430,9 @@ Public Class frmPaceEdit
         If e.Button = MouseButtons.Left Then
             ' See if the the mouse is over a LINEOBJ object
 
-            ThrottleChart.GraphPane.FindNearestObject(e.Location, Me.CreateGraphics, p, ptIndex)
+            Using g As Graphics = Me.CreateGraphics
+                ThrottleChart.GraphPane.FindNearestObject(e.Location, g, p, ptIndex)
+            End Using
 
             If p IsNot Nothing Then
                 If p.GetType Is GetType(LineObj) Then
@@ -476,7 +480,9 @@ Public Class frmPaceEdit
         ' You cannot change the context menu by checking objState in the ContextMenuBuilder event handler.  
         ' The context menu is set after the event handler returns.  
         ' So, change the contextmenu to the desired state before the click even happens
-        ThrottleChart.GraphPane.FindNearestObject(mousePt, Me.CreateGraphics, p, ptIndex)
+        Using g As Graphics = Me.CreateGraphics
+            ThrottleChart.GraphPane.FindNearestObject(mousePt, g, p, ptIndex)
+        End Using
 
         If p IsNot Nothing Then
             If p.GetType Is GetType(LineItem) AndAlso ptIndex >= 0 AndAlso CType(p, LineItem).Points(ptIndex).Tag = "Average" Then
