@@ -93,13 +93,13 @@ Partial Public Class WirelessThrottle
                     Dim read As Byte = CByte(Client.GetStream().ReadByte())
 
                     If read = 255 Then
-                        Dim BrakeValue As Byte = CByte(Client.GetStream().ReadByte())
-                        Dim ThrottleSwitch As Byte = CByte(Client.GetStream().ReadByte())
+                        Dim ThrottleValue As Byte = CByte(Client.GetStream().ReadByte())
+                        Dim BrakeSwitch As Byte = CByte(Client.GetStream().ReadByte())
                         ' Clears bits 6 and 7, leaving the value in the low six bits. For example
                         ' 197 (&HC5) gives 5. Bit 7 is passed on as the switch.
-                        Dim throttle As Byte = CByte(ThrottleSwitch And Not 64UL And Not 128UL)
+                        Dim BrakeValue As Byte = CByte(BrakeSwitch And Not 64UL And Not 128UL)
 
-                        RaiseEvent WirelessThrottleDataReceived(CarID, BrakeValue, throttle, BitHandling.IsBitSet(ThrottleSwitch, 7))
+                        RaiseEvent WirelessThrottleDataReceived(CarID, ThrottleValue, BrakeValue, BitHandling.IsBitSet(BrakeSwitch, 7))
                     End If
                 Catch ex As Exception
                     ' A timeout while still connected just skips this poll; only a dropped link
