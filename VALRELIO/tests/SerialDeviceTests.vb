@@ -22,10 +22,7 @@ Public Class SerialDeviceTests
             Assert.Equal(3, id)
         Finally
             RemoveHandler MyPB.RecordLap, onLap
-            MyPB.Close()
-            Simulators.Stop(sim, "quit")
-            MyPacers.KillWorker()
-            MyThrottleProcessor.Close()
+            ClosePowerbase(sim)
         End Try
     End Sub
 
@@ -46,10 +43,7 @@ Public Class SerialDeviceTests
             Assert.True(configs.TryTake(config, 3000))
             Assert.EndsWith("time f5 90", config)
         Finally
-            MyPB.Close()
-            Simulators.Stop(sim, "quit")
-            MyPacers.KillWorker()
-            MyThrottleProcessor.Close()
+            ClosePowerbase(sim)
         End Try
     End Sub
 
@@ -97,5 +91,13 @@ Public Class SerialDeviceTests
             scorpius.Close()
             Simulators.Stop(sim, "quit")
         End Try
+    End Sub
+
+    ' Closes the powerbase and its simulator, and ends the workers that Globals.CreateObjects started.
+    Private Shared Sub ClosePowerbase(sim As Process)
+        MyPB.Close()
+        Simulators.Stop(sim, "quit")
+        MyPacers.KillWorker()
+        MyThrottleProcessor.Close()
     End Sub
 End Class
